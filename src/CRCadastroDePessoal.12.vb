@@ -15,15 +15,13 @@ Partial Public Class CRCadastroDePessoal
             mvarDPFU As ADODB.Recordset
 
     ''' <summary>
-    ''' mvarRetorno is 0 when the copy succeeds, 1 when there is no recordset or no row, and 2 when
-    ''' validation, translation or a runtime error stops the load.
+    ''' mvarRetorno (declared with the other fields) is 0 when the copy succeeds, 1 when there is
+    ''' no recordset or no row, and 2 when validation, translation or a runtime error stops the load.
     ''' </summary>
-    Private mvarInicializado As Boolean, _
-            mvarRetorno As Short
+    Private mvarInicializado As Boolean
 
     Private mvarPessoaFisica As Boolean, _
-            mvarCodEmpresa As String, _
-            mvarCodPessoa As Integer
+            mvarCodEmpresa As String
 
     Private mpfuCodBancoPgto As String, _
             mpfuNroDigCCorrente As String, _

@@ -11,8 +11,6 @@ Partial Public Class CRCadastroDePessoal
     ''' </summary>
     Private Const ObjectID As String = "CRCadPes"
 
-    Private mvarDset As ADODB.Recordset
-    Private mvarDPFU As ADODB.Recordset
     Private mvarCodEmpLotac As String
     Private mvarCodEmpCargo As String
     Private mvarOcorrVerif() As String
@@ -24,7 +22,6 @@ Partial Public Class CRCadastroDePessoal
     Private mvarRetorno As Short
     Private mvarTmpPath As String
     Private mvarCadastroNormal As Boolean
-    Private mvarCodEmpresa As String
     Private mvarPffNroMltAnt As Integer
     Private mvarControleMatrGlobal As Boolean
     Private mvarMatrPorAgrupamento As Boolean
@@ -160,48 +157,7 @@ Partial Public Class CRCadastroDePessoal
     Private mpjuEspecialidade As String
     Private mpjuNomeContato As String
     Private mpfiDenomEspecialidade As String
-    Private mpfuNroDigCCorrente As String
     Private mpfuTipoCCorrente As Short
-    Private mpfuTipoSalario As String
-    Private mpfuCodRecebimento As String
-    Private mpfuCodLotacao As String
-    Private mpfuCodMaoObra As String
-    Private mpfuCodCentroCusto As String
-    Private mpfuDtInicioContrato As Object
-    Private mpfuTipoContrato As String
-    Private mpfuMotivoContrato As String
-    Private mpfuDtTerminoContrato As Object
-    Private mpfuDtTermProrrogContr As Object
-    Private mpfuCodGRPS As Short
-    Private mpfuCategTrab As String
-    Private mpfuClasseContrib As String
-    Private mpfuOcorrencia As String
-    Private mpfuObservacao As String
-    Private mpfuObservacao1 As String
-    Private mpfuObservacao2 As String
-    Private mpfuObservacao3 As String
-    Private mpfuObservacao4 As String
-    Private mpfuIdRecMesAnt As Short
-    Private mpfuIdRecMesAtu As Short
-    Private mpfuIdRefDissidio As Short
-    Private mpfuCodPessoaSuperv As Integer
-    Private mpfuDenomTipoSalario As String
-    Private mpfuDenomMaoObra As String
-    Private mpfuDenomTipoContr As String
-    Private mpfuDenomMotivoContr As String
-    Private mpfuDenomCodRecebimento As String
-    Private mpfuNomeBanco As String
-    Private mpfuTipoBanco As String
-    Private mpfuDenomLotacao As String
-    Private mpfuCodTime As String
-    Private mpfuIDFuncionario As String
-    Private mpfuIDFuncionarioData As Object
-    Private mpfuRequisVaga As Short
-    Private mpfuDireitoBaixada As Short
-    Private mpfuAlojar As Short
-    Private mpfuTipoAlojamento As String
-    Private mpfuCodAlojamento As String
-    Private mpfuCodSubContratado As String
     Private mpffCodSindicato As String
     Private mpffCodCargo As String
     Private mpffNivelSalarial As Short
@@ -282,12 +238,6 @@ Partial Public Class CRCadastroDePessoal
     Private mvarAprovAdmissao As Short
     Private mHistSenha As Short
     Private mTipoRateioProjeto As Short
-    Private mpfuESIndSimples As Short
-    Private mpfuESCodCateg As String
-    Private mpfuESGrauExp As Short
-    Private mpfuESTpContaBancaria As Short
-    Private mpfuESCodMotCtrPrazo As String
-    Private mpfuESDesMotCtrPrazo As String
     Private mpffESTpAdmissao As Short
     Private mpffESIndAdmissao As Short
     Private mpffESIndPrimeiroEmprego As Short
