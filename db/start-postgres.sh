@@ -4,6 +4,7 @@
 # crcadpes and loads db/schema.sql into it. Each run starts from an empty cluster.
 # Stop it with: su postgres -c "$(ls -d /usr/lib/postgresql/*/bin | tail -1)/pg_ctl -D /tmp/crcadpes80-pg stop"
 set -euo pipefail
+export LC_ALL=C.UTF-8   # the cluster takes no locale of the caller's, such as pt_BR, that may not be installed
 cd "$(dirname "$0")"
 if ! ls /usr/lib/postgresql/*/bin/initdb >/dev/null 2>&1; then
     apt-get update
