@@ -142,6 +142,9 @@ Trata_Erro:
 	
 	Private Sub Class_Initialize_VB6()
 		VisualBasic6_Support.EnsureVB6LibraryInitialization()
+		' Another instance's termination may have cleared the shared oErro: make it again, as
+		' CR_Conecta makes oSql again.
+		If CRCPesLib.oErro Is Nothing Then CRCPesLib.oErro = New CRErro80.CRGerenciadorDeErros
 	End Sub
 	
 	
