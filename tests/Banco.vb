@@ -36,6 +36,22 @@ Public Module Banco
         Return cad
     End Function
 
+    ''' <summary>Sets each property by its name.</summary>
+    Public Sub Define(ByVal cad As CRCadastroDePessoal, ByVal valores As Dictionary(Of String, Object))
+        For Each par As KeyValuePair(Of String, Object) In valores
+            CallByName(cad, par.Key, CallType.Let, par.Value)
+        Next
+    End Sub
+
+    ''' <summary>Each property gives its value back; a date set as dd/mm/yyyy text comes back as that date.</summary>
+    Public Sub ConfereValores(ByVal lido As CRCadastroDePessoal, ByVal valores As Dictionary(Of String, Object))
+        For Each par As KeyValuePair(Of String, Object) In valores
+            Dim valor As Object = CallByName(lido, par.Key, CallType.Get)
+            If TypeOf valor Is Date Then valor = Format(valor, "dd/MM/yyyy")
+            Assert.Equal(par.Key & "=" & CStr(par.Value), par.Key & "=" & CStr(valor))
+        Next
+    End Sub
+
     Private Function Comando(ByVal cn As NpgsqlConnection, ByVal sql As String, ByVal valores As Object()) As NpgsqlCommand
         Dim cmd As New NpgsqlCommand(sql, cn)
         For i As Integer = 0 To valores.Length - 1

@@ -32,9 +32,7 @@ Public Class DadosFuncionaisTests
     End Function
 
     Private Shared Sub Grava(ByVal cad As CRCadastroDePessoal, ByVal valores As Dictionary(Of String, Object))
-        For Each par As KeyValuePair(Of String, Object) In valores
-            CallByName(cad, par.Key, CallType.Let, par.Value)
-        Next
+        Define(cad, valores)
         cad.CR_EditaDadosFuncionais()
         Assert.Equal(0S, cad.CR_oRetorno)
     End Sub
@@ -72,11 +70,7 @@ Public Class DadosFuncionaisTests
         lido.CR_EEMCodPessoa = cad.CR_EEMCodPessoa
         lido.CR_BuscaDadosFuncionais()
         Assert.Equal(0S, lido.CR_oRetorno)
-        For Each par As KeyValuePair(Of String, Object) In valores
-            Dim valor As Object = CallByName(lido, par.Key, CallType.Get)
-            If TypeOf valor Is Date Then valor = Format(valor, "dd/MM/yyyy")
-            Assert.Equal(par.Key & "=" & CStr(par.Value), par.Key & "=" & CStr(valor))
-        Next
+        ConfereValores(lido, valores)
         Assert.Equal({"BANCO DO SUL", "A", "FINANCEIRO", "ANALISTA"}, {lido.CR_PFUNomeBanco, lido.CR_PFUTipoBanco, lido.CR_PFUDenomLotacao, lido.CR_PFFDenomCargo})
         Assert.Equal({"TIPOSAL", "MAOOBRA", "CODRECEB", "MOTCONTR", "TIPCONTR", "CAGEDRES", "CAUSARES", "FGCAURES", "MOTVOSAI", "RACAURES", "TPADCAGE", "TPSLRAIS", "TPADRAIS", "TPADFGTS", "TIPBENEF", "VINCRAIS", "RACACOR"}.Select(Function(t) denominacoes(t)),
                      {lido.CR_PFUDenomTipoSalario, lido.CR_PFUDenomMaoObra, lido.CR_PFUDenomCodRecebimento, lido.CR_PFUDenomMotivoContr, lido.CR_PFUDenomTipoContr,

@@ -3,9 +3,7 @@ Imports Xunit
 Public Class DadosPessoaisTests
     ''' <summary>Sets each property, saves, loads on a new instance and gives that instance back.</summary>
     Private Shared Function GravaELe(ByVal cad As CRCadastroDePessoal, ByVal valores As Dictionary(Of String, Object), ByVal fisica As Boolean, Optional ByVal customID As String = "") As CRCadastroDePessoal
-        For Each par As KeyValuePair(Of String, Object) In valores
-            CallByName(cad, par.Key, CallType.Let, par.Value)
-        Next
+        Define(cad, valores)
         cad.CR_EditaDadosPessoais()
         Assert.Equal(0S, cad.CR_oRetorno)
         Dim lido As CRCadastroDePessoal = Conectado(cad.CR_EEMCodEmpresa, fisica)
@@ -15,15 +13,6 @@ Public Class DadosPessoaisTests
         Assert.Equal(0S, lido.CR_oRetorno)
         Return lido
     End Function
-
-    ''' <summary>Each value comes back the same; a date set as dd/mm/yyyy text comes back as that date.</summary>
-    Private Shared Sub ConfereValores(ByVal lido As CRCadastroDePessoal, ByVal valores As Dictionary(Of String, Object))
-        For Each par As KeyValuePair(Of String, Object) In valores
-            Dim valor As Object = CallByName(lido, par.Key, CallType.Get)
-            If TypeOf valor Is Date Then valor = Format(valor, "dd/MM/yyyy")
-            Assert.Equal(par.Key & "=" & CStr(par.Value), par.Key & "=" & CStr(valor))
-        Next
-    End Sub
 
     Private Shared Function Denominacao(ByVal tabela As String, ByVal texto As String) As String
         Dim codigo As String = Guid.NewGuid().ToString("N").Substring(0, 8)

@@ -103,12 +103,8 @@ Public Class MatriculaTests
 
     <Fact>
     Public Sub TrocaStatusAprov_grava_o_status_especifico()
-        Dim empresa As String = NovaEmpresa()
-        Dim codigo As Integer = NovaPessoa(empresa, "APROVANDO").CR_EEMCodPessoa
-        Dim cad As CRCadastroDePessoal = Conectado(empresa)
-        cad.CR_EEMCodPessoa = codigo
-        cad.CR_EEMNomeExtenso = "APROVANDO"
-        cad.CR_EEMNroMatricula = 1
+        Dim cad As CRCadastroDePessoal = NovaPessoa(NovaEmpresa(), "APROVANDO")
+        Dim codigo As Integer = cad.CR_EEMCodPessoa
         cad.CR_iAprovAdmissao = 1
         cad.CR_EEMCandidatoEspecif = 2
         cad.CR_TrocaStatusAprov()
@@ -119,12 +115,8 @@ Public Class MatriculaTests
 
     <Fact>
     Public Sub AlteraTipoPessoa_grava_o_tipo_e_a_matricula()
-        Dim empresa As String = NovaEmpresa()
-        Dim codigo As Integer = NovaPessoa(empresa, "TIPO").CR_EEMCodPessoa
-        Dim cad As CRCadastroDePessoal = Conectado(empresa)
-        cad.CR_EEMCodPessoa = codigo
-        cad.CR_EEMNomeExtenso = "TIPO"
-        cad.CR_EEMNroMatricula = 1
+        Dim cad As CRCadastroDePessoal = NovaPessoa(NovaEmpresa(), "TIPO")
+        Dim codigo As Integer = cad.CR_EEMCodPessoa
         cad.CR_EEMUltimaSituacao = "3"
         cad.CR_PESTipoPessoa = "EST"
         cad.CR_AlteraTipoPessoa()
