@@ -8,7 +8,7 @@ Namespace CRSql80
 
     Public Class CRSql
         Private Shared ReadOnly Numero As New Regex("\G *(-?\d+)")
-        Private Shared ReadOnly Decimal_ As New Regex("\G *(-?\d+(?:[.,]\d+)?(?:E[+-]?\d+)?)", RegexOptions.IgnoreCase)
+        Private Shared ReadOnly NumeroDecimal As New Regex("\G *(-?\d+(?:[.,]\d+)?(?:E[+-]?\d+)?)", RegexOptions.IgnoreCase)
         Private Shared ReadOnly Data As New Regex("\G *(\d{1,2})/(\d{1,2})/(\d{4})(?: (\d{1,2}):(\d{2})(?::(\d{2}))?)?")
         Private Shared ReadOnly MarcaNull As New Regex("\G\s+NULL(?=\s*[)=])", RegexOptions.IgnoreCase)
         Private Shared ReadOnly FimDeColuna As New Regex("\w+\.\w+$")
@@ -46,7 +46,7 @@ Namespace CRSql80
                     saida.Append(m.Groups(1).Value)
                     i += 1 + m.Length
                 ElseIf c = "#"c Then
-                    m = Decimal_.Match(pSQL, i + 1)
+                    m = NumeroDecimal.Match(pSQL, i + 1)
                     If Not m.Success Then Return Falha("# with no number at position " & i & ".")
                     saida.Append(m.Groups(1).Value.Replace(","c, "."c))
                     i += 1 + m.Length
@@ -55,7 +55,7 @@ Namespace CRSql80
                     i += 1
                 ElseIf c = "@"c Then
                     m = Data.Match(pSQL, i + 1)
-                    Dim literal As String = If(m.Success, Literal_(m), Nothing)
+                    Dim literal As String = If(m.Success, LiteralDeData(m), Nothing)
                     If literal Is Nothing Then Return Falha("@ with no valid dd/mm/yyyy date at position " & i & ".")
                     saida.Append(literal)
                     i += 1 + m.Length
@@ -74,7 +74,7 @@ Namespace CRSql80
         End Function
 
         ''' <summary>The date as an ISO literal, which PostgreSQL reads whatever its DateStyle; Nothing when it is no date.</summary>
-        Private Shared Function Literal_(ByVal m As Match) As String
+        Private Shared Function LiteralDeData(ByVal m As Match) As String
             Dim g As GroupCollection = m.Groups
             Dim valor As DateTime
             Dim texto As String = g(3).Value & "-" & g(2).Value.PadLeft(2, "0"c) & "-" & g(1).Value.PadLeft(2, "0"c)

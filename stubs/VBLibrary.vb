@@ -1,7 +1,6 @@
 ' Stand-in for VBLibrary, the VB6 migration support library: the VB6 functions that the migrated
 ' code calls, handing on to Microsoft.VisualBasic where it has them.
 Imports System.IO
-Imports System.Text
 
 Namespace VBLibrary
 
@@ -24,42 +23,12 @@ Namespace VBLibrary
 
     Public Class VB6Methods
         ''' <summary>
-        ''' VB6 Format: a date takes VB6's date codes (d, m, y, h, n, s; "mm" is the month unless it
-        ''' follows an hour), a number .NET's digit placeholders, which VB6's "0" and "#" match.
+        ''' VB6 Format. In a date's format "m" is the month, as in "dd/mm/yyyy", and "/" stands as
+        ''' written; a number's "0" and "#" placeholders mean what they mean in .NET.
         ''' </summary>
         Public Shared Function Format6(ByVal Expression As Object, ByVal Style As String, ByVal DayOfWeek As Integer, ByVal WeekOfYear As Integer) As String
-            If TypeOf Expression Is DateTime Then Return CDate(Expression).ToString(FormatoData(Style))
+            If TypeOf Expression Is DateTime Then Return CDate(Expression).ToString(Style.Replace("m", "M").Replace("/", "\/"))
             Return Strings.Format(Expression, Style)
-        End Function
-
-        Private Shared Function FormatoData(ByVal vb6 As String) As String
-            Dim saida As New StringBuilder
-            Dim aposHora As Boolean = False
-            Dim i As Integer = 0
-            While i < vb6.Length
-                Dim c As Char = Char.ToLowerInvariant(vb6(i))
-                Dim n As Integer = 1
-                While "dmyhns".Contains(c) AndAlso i + n < vb6.Length AndAlso Char.ToLowerInvariant(vb6(i + n)) = c
-                    n += 1
-                End While
-                Select Case c
-                    Case "h"c
-                        saida.Append("H"c, n)
-                        aposHora = True
-                    Case "m"c
-                        saida.Append(If(aposHora, "m"c, "M"c), n)
-                        aposHora = False
-                    Case "n"c
-                        saida.Append("m"c, n)
-                    Case "d"c, "y"c, "s"c
-                        saida.Append(c, n)
-                        aposHora = False
-                    Case Else
-                        saida.Append("\"c).Append(vb6(i))
-                End Select
-                i += n
-            End While
-            Return saida.ToString()
         End Function
 
         Public Shared Function IsDate6(ByVal Expression As Object) As Boolean
