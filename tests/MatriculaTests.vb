@@ -147,6 +147,16 @@ Public Class MatriculaTests
     End Sub
 
     <Fact>
+    Public Sub AtualizaSituacao_com_data_anterior_que_nao_e_data_desfaz_tudo()
+        Dim cad As CRCadastroDePessoal = NovaPessoa(NovaEmpresa(), "SITUACAO INVALIDA")
+        cad.CR_PFFDtRescisao = "10/11/2026"
+        Assert.Contains("error 1019", Erros(Sub() cad.CR_AtualizaSituacao("32/13/2026")))
+        Assert.Equal(2S, cad.CR_oRetorno)
+        Assert.Equal("1", CStr(Escalar("SELECT mteUltSituacao FROM MATRICULA_EXTERNA WHERE mteCodPessoa = @p0", cad.CR_EEMCodPessoa)))
+        Assert.Equal(0L, Conta("SITUACAO_PESSOA", "sitCodPessoa", cad.CR_EEMCodPessoa))
+    End Sub
+
+    <Fact>
     Public Sub AlteraMultiContrato_inclui_mantem_e_remove_o_contrato()
         Dim empresa As String = NovaEmpresa()
         Dim cad As CRCadastroDePessoal = NovaPessoa(empresa, "MULTI")
