@@ -11,7 +11,6 @@ Namespace ADODB
 
     Public Enum CommandTypeEnum
         adCmdUnspecified = -1
-        adCmdText = 1
     End Enum
 
     ''' <summary>
