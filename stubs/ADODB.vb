@@ -113,7 +113,7 @@ Namespace ADODB
         End Property
 
         Public Sub MoveNext()
-            If EOF Then Throw New InvalidOperationException("Either BOF or EOF is True, or the current record has been deleted.")
+            If EOF Then Throw New InvalidOperationException("The recordset has no current row.")
             mPos += 1
         End Sub
 
@@ -124,8 +124,8 @@ Namespace ADODB
         ''' <summary>The value of the named column in the current row; the name is found without regard to case.</summary>
         Friend Function Valor(ByVal name As String) As Object
             Dim i As Integer = mNames.FindIndex(Function(n) String.Equals(n, name, StringComparison.OrdinalIgnoreCase))
-            If i < 0 Then Throw New IndexOutOfRangeException("Item cannot be found in the collection corresponding to the requested name or ordinal: " & name)
-            If EOF Then Throw New InvalidOperationException("Either BOF or EOF is True, or the current record has been deleted.")
+            If i < 0 Then Throw New IndexOutOfRangeException("The recordset has no column named " & name & ".")
+            If EOF Then Throw New InvalidOperationException("The recordset has no current row.")
             Return mRows(mPos)(i)
         End Function
     End Class

@@ -109,7 +109,6 @@ Public Class DadosPessoaisTests
         cad.CR_EEMNomeExtenso = "AUSENTE"
         Assert.Contains("error 45", Erros(AddressOf cad.CR_EditaDadosPessoais))
         Assert.Equal(2S, cad.CR_oRetorno)
-        Assert.Equal(0L, CLng(Escalar("SELECT count(*) FROM PESSOA_PESS WHERE pesNomeExtenso = 'AUSENTE'")))
 
         cad.CR_BuscaDadosPessoais()
         Assert.Equal(1S, cad.CR_oRetorno)

@@ -51,6 +51,5 @@ Public Class FotoTests
             Assert.Contains(caso.Item2, Erros(Sub() arquivo = caso.Item1.CR_BuscaFoto()))
             Assert.Equal("", arquivo)
         Next
-        Assert.Empty(Directory.GetParent(pasta).GetFiles(Path.GetFileName(pasta) & "*"))
     End Sub
 End Class

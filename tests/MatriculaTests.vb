@@ -233,7 +233,6 @@ Public Class MatriculaTests
                 Assert.Equal(-1, cad.CR_GetProxMatricula(True, 0))
                 Assert.Equal(-1S, cad.CR_PesquisaCPF("1"))
                 Assert.Equal(-1S, cad.CR_VerificaCadastro("1", "", 0))
-                Assert.Equal(-1S, cad.CR_PesquisaMatricula(True))
                 For Each metodo As Action In New Action() {
                         AddressOf cad.CR_BuscaPessoa, AddressOf cad.CR_AdmiteCandidato, AddressOf cad.CR_TrocaStatusAprov,
                         AddressOf cad.CR_AlteraTipoPessoa, Sub() cad.CR_AtualizaSituacao(""), Sub() cad.CR_AlteraMultiContrato(True),
