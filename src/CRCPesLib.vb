@@ -23,8 +23,8 @@ Module CRCPesLib
 
     ''' <summary>
     ''' The strings above start empty. These objects are shared by all CRCadastroDePessoal
-    ''' instances, and any instance's termination sets oErro and oSql to Nothing: the next new
-    ''' instance makes oErro again, and CR_Conecta makes oSql again.
+    ''' instances, and the termination of the last live instance sets oErro and oSql to Nothing:
+    ''' the next new instance makes oErro again, and CR_Conecta makes oSql again.
     ''' </summary>
     Public oSql As New CRSql80.CRSql
     Public oDll As New CRLib80.CRBiblioteca

@@ -38,6 +38,7 @@ Partial Public Class CRCadastroDePessoal
                 iMaxPessoa = dset.Fields("m").Value
             End If
         End If
+        dset.Close()
 
         s = "SELECT * FROM CONTROLE_GLOBAL"
         oSql = CRCPesLib.oSql

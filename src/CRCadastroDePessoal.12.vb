@@ -317,10 +317,10 @@ Partial Public Class CRCadastroDePessoal
             Else
                 mpfuAlojar = .Fields("pfuAlojar").Value
             End If
-            If VB6VariantMethods.IsNull6(.Fields("pfuTipoCCorrente").Value) Then
+            If VB6VariantMethods.IsNull6(.Fields("pfuTipoAlojamento").Value) Then
                 mpfuTipoAlojamento = ""
             Else
-                mpfuTipoAlojamento = .Fields("pfuTipoCCorrente").Value
+                mpfuTipoAlojamento = .Fields("pfuTipoAlojamento").Value
             End If
             If VB6VariantMethods.IsNull6(.Fields("pfuCodAlojamento").Value) Then
                 mpfuCodAlojamento = ""

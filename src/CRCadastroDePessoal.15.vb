@@ -140,9 +140,14 @@ Trata_Erro:
 		
 	End Sub
 	
+	' Instances made and not yet terminated. Only the last one's termination clears the shared
+	' oErro and oSql.
+	Private Shared mvarInstancias As Integer
+	
 	Private Sub Class_Initialize_VB6()
 		VisualBasic6_Support.EnsureVB6LibraryInitialization()
-		' Another instance's termination may have cleared the shared oErro: make it again, as
+		mvarInstancias = mvarInstancias + 1
+		' The last instance's termination may have cleared the shared oErro: make it again, as
 		' CR_Conecta makes oSql again.
 		If CRCPesLib.oErro Is Nothing Then CRCPesLib.oErro = New CRErro80.CRGerenciadorDeErros
 	End Sub
@@ -165,10 +170,13 @@ Trata_Erro:
 		mvarCn = Nothing
 		mvarDset = Nothing
 		mvarDPFU = Nothing
-		' These are module-wide objects shared by every instance. Clearing them here clears them
-		' for all instances.
-		CRCPesLib.oErro = Nothing
-		CRCPesLib.oSql = Nothing
+		' These are module-wide objects shared by every instance, so they are cleared only when no
+		' other instance is left to use them.
+		mvarInstancias = mvarInstancias - 1
+		If mvarInstancias = 0 Then
+			CRCPesLib.oErro = Nothing
+			CRCPesLib.oSql = Nothing
+		End If
 		
 	End Sub
 	

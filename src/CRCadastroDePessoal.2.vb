@@ -255,6 +255,7 @@ TrataErro:
             lsSQL = lsSQL & "] WHERE CodPessoa=%" & pIUP
             lsSQL = lsSQL & " AND DataAlteracao=@" & VB6Methods.Format6(VB.Now, "dd/mm/yyyy", 0, 0)
         End If
+        rsAux.Close()
         With oSql
             If .CR_Traduz(lsSQL, False) Then
                 mvarCn.Execute(.CR_SQLGerado, , -1)
@@ -291,12 +292,13 @@ TrataErro:
                 iTotReg = iTotReg + 1
                 If iTotReg > iLimite Then
                     bExcederamAoTotal = True
-                    sDataBase = rsAux.Fields("DataAlteracao").Value
+                    sDataBase = VB6Methods.Format6(rsAux.Fields("DataAlteracao").Value, "dd/mm/yyyy", 0, 0)
                     Exit Do
                 End If
                 rsAux.MoveNext()
                 Call VB6Methods.DoEvents6()
             Loop
+            rsAux.Close()
 
             ' Without more rows than the limit, nothing is deleted.
             If bExcederamAoTotal Then

@@ -814,7 +814,7 @@ Partial Public Class CRCadastroDePessoal
 		
 		End Get
 		Set
-				mpfuTipoCCorrente = CShort(Val(Value))
+				mpfuTipoAlojamento = Value
 		
 		End Set
 	End Property

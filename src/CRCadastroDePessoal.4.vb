@@ -842,6 +842,7 @@ Fim:
                 mvarCn.Execute(.CR_SQLGerado)
             Else
                 Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (Admite)", 1)
+                mvarCn.RollbackTrans()
                 mvarRetorno = 2
                 Exit Sub
             End If
@@ -878,6 +879,7 @@ Fim:
                 mvarCn.Execute(.CR_SQLGerado)
             Else
                 Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (Admite)", 1)
+                mvarCn.RollbackTrans()
                 mvarRetorno = 2
                 Exit Sub
             End If
@@ -904,6 +906,7 @@ Fim:
                 mvarCn.Execute(.CR_SQLGerado)
             Else
                 Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (Admite)", 1)
+                mvarCn.RollbackTrans()
                 mvarRetorno = 2
                 Exit Sub
             End If
@@ -970,6 +973,7 @@ vError:
             Loop
             CR_PesquisaCPF = lIndice
         End If
+        lRs.Close()
 
 SaidaDaFuncao:
         lRs = Nothing

@@ -177,6 +177,7 @@ Trata_Erro:
 					mvarCn.Execute(.CR_SQLGerado, , -1)
 				Else
 					ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (StatusAprov)", 1)
+					mvarCn.RollbackTrans()
 					mvarRetorno = 2
 					Exit Sub
 				End If
@@ -206,6 +207,7 @@ Trata_Erro:
 					mvarCn.Execute(.CR_SQLGerado, , -1)
 				Else
 					ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (StatusAprov)", 1)
+					mvarCn.RollbackTrans()
 					mvarRetorno = 2
 					Exit Sub
 				End If
@@ -225,6 +227,7 @@ Trata_Erro:
 	                mvarCn.Execute(.CR_SQLGerado, , -1)
 	            Else
 	                ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (StatusAprov)", 1)
+	                mvarCn.RollbackTrans()
 	                mvarRetorno = 2
 	                Exit Sub
 	            End If
@@ -319,8 +322,9 @@ Trata_Erro:
 					VB6Methods.DoEvents6()
 				Loop 
 				
-				CR_VerificaCadastro = nCont
+				CR_VerificaCadastro = nCont + 1
 			End If
+			rs.Close()
 			
 Fim: 
 			

@@ -65,6 +65,7 @@ Partial Public Class CRCadastroDePessoal
 		Else
 			mExisteRec = 0
 		End If
+		R1.Close()
 		
 		sSql = "SELECT * FROM PESSOA_FIS_FUNC"
 		sSql = sSql & " WHERE "

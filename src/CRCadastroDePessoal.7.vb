@@ -175,6 +175,7 @@ TrataErro:
         End If
 
         mvarCn.CommitTrans()
+        mvarRetorno = 0
 
 ExitProc:
 
@@ -221,6 +222,7 @@ TrataErro:
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
 				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (AlteraTipoPessoa)", 1)
+				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
 			End If
@@ -250,6 +252,7 @@ TrataErro:
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
 				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (AlteraTipoPessoa)", 1)
+				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
 			End If
@@ -264,6 +267,7 @@ TrataErro:
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
 				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (AlteraTipoPessoa)", 1)
+				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
 			End If

@@ -92,6 +92,7 @@ Partial Public Class CRCadastroDePessoal
 
             If Not rs.EOF Then 'a matrícula já existe
                 Call oErro.CR_ExibeErros(686, "", 16, "CRCadPes (GetProxMatricula)", 1)
+                rs.Close()
                 GoTo Sair_Proc
             End If
 

@@ -469,7 +469,7 @@ Partial Public Class CRCadastroDePessoal
                         Else
                             Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (EditaDadosPessoais)", 0)
                             mvarRetorno = 2
-                            Exit Sub
+                            GoTo Erro_SQL
                         End If
                     End With
 
@@ -484,7 +484,7 @@ Partial Public Class CRCadastroDePessoal
                             Else
                                 Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (EditaDadosPessoais)", 1)
                                 mvarRetorno = 2
-                                Exit Sub
+                                GoTo Erro_SQL
                             End If
                         End With
                     End If

@@ -553,7 +553,7 @@ Partial Public Class CRCadastroDePessoal
                 A = CRCPesLib.oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, ObjectID & " (AtualizaAcesso)", 1)
                 ' A failed translation here skips all the writes below, because nothing has been
                 ' changed yet.
-                GoTo CR_FINAL
+                mvarRetorno = 2 : GoTo CR_FINAL
             End If
         End With
 
@@ -585,6 +585,7 @@ Partial Public Class CRCadastroDePessoal
             vSQL = vSQL & ",TrocaSenhaProximoAcesso = %" & pAcesso.TrocaSenhaProximoAcesso
             vSQL = vSQL & " WHERE CodPessoa = %" & mvarCodPessoa
         End If
+        rsAcesso.Close()
 
         With CRCPesLib.oSql
             If .CR_Traduz(vSQL, False) Then
@@ -634,6 +635,7 @@ Partial Public Class CRCadastroDePessoal
             vSQL = vSQL & ", AprovaAumentoQuadro = %" & pAcesso.AprovaAumentoQuadro
             vSQL = vSQL & " WHERE CodPessoa = %" & mvarCodPessoa
         End If
+        rsAcesso.Close()
 
         With CRCPesLib.oSql
             If .CR_Traduz(vSQL, False) Then

@@ -15,7 +15,8 @@ Public Class DadosFuncionaisTests
             {"CR_PFUESGrauExp", 2S}, {"CR_PFFCodSindicato", "S1"}, {"CR_PFFCodCargo", "C1"}, {"CR_PFFNivelSalarial", 4S},
             {"CR_PFFValorSalario", 3500.55}, {"CR_PFFCodHorario", "H8"}, {"CR_PFFNroRegistro", 321}, {"CR_PFFDataInicioATS", "02/02/2026"},
             {"CR_PFFAvisoIndenizado", 1S}, {"CR_PFFESVlrSalVariavel", 120.5}, {"CR_PFFESTpRegimeTrab", 1S}, {"CR_PFFRAISMes13Sal", 12S},
-            {"CR_PFFFGTSContaVinc", "998877"}, {"CR_PFFDiasVlTransp", 22S}, {"CR_PFFESESNrApolice", "AP-1"}}
+            {"CR_PFFFGTSContaVinc", "998877"}, {"CR_PFFDiasVlTransp", 22S}, {"CR_PFFESESNrApolice", "AP-1"},
+            {"CR_PFUTipoAlojamento", "CASA"}}
         For Each par As KeyValuePair(Of String, String) In New Dictionary(Of String, String) From {
                 {"TIPOSAL", "CR_PFUTipoSalario"}, {"MAOOBRA", "CR_PFUCodMaoObra"}, {"CODRECEB", "CR_PFUCodRecebimento"},
                 {"MOTCONTR", "CR_PFUMotivoContrato"}, {"TIPCONTR", "CR_PFUTipoContrato"}, {"CAGEDRES", "CR_PFFCAGEDCausaResc"},

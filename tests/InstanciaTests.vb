@@ -10,4 +10,12 @@ Public Class InstanciaTests
         Assert.Contains("error 1005", Erros(Sub() resultado = cad.CR_GetProxMatricula(True, 0)))
         Assert.Equal(-1, resultado)
     End Sub
+
+    <Fact>
+    Public Sub Um_Dispose_deixa_as_outras_instancias_trabalhando()
+        Dim viva As CRCadastroDePessoal = Conectado(NovaEmpresa())
+        Conectado().Dispose()
+        viva.CR_EEMNomeExtenso = "VIVA"
+        Assert.True(viva.CR_GetProxMatricula(True, 0) > 0)
+    End Sub
 End Class

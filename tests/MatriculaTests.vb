@@ -213,13 +213,13 @@ Public Class MatriculaTests
         Assert.Equal({linha1, linha2}, {busca.CR_GetOcorrencia(1), busca.CR_GetOcorrencia(2)})
         Assert.Equal(0S, busca.CR_PesquisaCPF("nenhum"))
 
-        ' The count is the last index of the list, which starts at 0.
-        Assert.Equal(1S, busca.CR_VerificaCadastro("P" & cpf, "", 0))
+        ' The count of matches; the list starts at 0.
+        Assert.Equal(2S, busca.CR_VerificaCadastro("P" & cpf, "", 0))
         Assert.Equal({linha1, linha2}, {busca.CR_GetOcorrencia(0), busca.CR_GetOcorrencia(1)})
         Assert.Equal("", busca.CR_GetOcorrencia(2))
-        Assert.Equal(0S, busca.CR_VerificaCadastro("P" & cpf, "SEGUNDA" & cpf, 1))
+        Assert.Equal(1S, busca.CR_VerificaCadastro("P" & cpf, "SEGUNDA" & cpf, 1))
         Assert.Equal(linha2, busca.CR_GetOcorrencia(0))
-        Assert.Equal(0S, busca.CR_VerificaCadastro("", "PRIMEIRA" & cpf, 0))
+        Assert.Equal(1S, busca.CR_VerificaCadastro("", "PRIMEIRA" & cpf, 0))
         Assert.Equal(linha1, busca.CR_GetOcorrencia(0))
     End Sub
 
