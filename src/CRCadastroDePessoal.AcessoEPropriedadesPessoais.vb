@@ -25,13 +25,13 @@ Partial Public Class CRCadastroDePessoal
         ' All public members that query the database return early until the component is
         ' initialized.
         If Not mvarInicializado Then
-            Call oErro.CR_ExibeErros(1005, "", 16, "CRCadPes (BuscaAcesso)", 1)
+            Call oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (BuscaAcesso)", 1)
             Exit Function
         End If
 
         ' Person codes start at 1; zero or a negative code is rejected before any query is run.
         If pIUP < 1 Then
-            Call oErro.CR_ExibeErros(1034, "", 16, "CRCadPes (BuscaAcesso)", 1)
+            Call oErro.CR_ExibeErros(1034, "", vbCritical, "CRCadPes (BuscaAcesso)", 1)
             Exit Function
         End If
 
@@ -44,7 +44,7 @@ Partial Public Class CRCadastroDePessoal
             If .CR_Traduz(lsSQL, False) Then
                 rsAux = mvarCn.Execute(.CR_SQLGerado, , 0)
             Else
-                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (BuscaAcesso)", 1)
+                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (BuscaAcesso)", 1)
                 GoTo Saida
             End If
         End With
@@ -78,7 +78,7 @@ Partial Public Class CRCadastroDePessoal
             If .CR_Traduz(lsSQL, False) Then
                 rsAux = mvarCn.Execute(.CR_SQLGerado, , 0)
             Else
-                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (BuscaAcesso)", 1)
+                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (BuscaAcesso)", 1)
                 GoTo Saida
             End If
         End With
@@ -109,7 +109,7 @@ Saida:
 ' The error is shown and the function still returns through Saida, so the caller gets the object
 ' as far as it was filled.
 TrataErro:
-        Call oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes (BuscaAcesso)", 0)
+        Call oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (BuscaAcesso)", 0)
         Resume Saida
     End Function
 
@@ -134,12 +134,12 @@ TrataErro:
         sOpcao = ""
 
         If Not mvarInicializado Then
-            Call oErro.CR_ExibeErros(1005, "", 16, "CRCadPes (BuscaAcesso)", 1)
+            Call oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (BuscaAcesso)", 1)
             GoTo Saida
         End If
 
         If pIUP < 1 Then
-            Call oErro.CR_ExibeErros(1034, "", 16, "CRCadPes (BuscaAcesso)", 1)
+            Call oErro.CR_ExibeErros(1034, "", vbCritical, "CRCadPes (BuscaAcesso)", 1)
             GoTo Saida
         End If
 
@@ -162,7 +162,7 @@ TrataErro:
             If .CR_Traduz(lsSQL, False) Then
                 rsAux = mvarCn.Execute(.CR_SQLGerado, , 0)
             Else
-                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (BuscaAcesso)", 1)
+                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (BuscaAcesso)", 1)
                 GoTo Saida
             End If
         End With
@@ -186,7 +186,7 @@ Saida:
         CR_SenhaJaFoiUsada = bJaUsada
         Exit Function
 TrataErro:
-        Call oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes (BuscaAcesso)", 0)
+        Call oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (BuscaAcesso)", 0)
         ' On an error the password counts as not used, so a failed check never blocks a change.
         bJaUsada = False
         Resume Saida
@@ -232,7 +232,7 @@ TrataErro:
             If .CR_Traduz(lsSQL, False) Then
                 rsAux = mvarCn.Execute(.CR_SQLGerado, , 0)
             Else
-                oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "(SalvaHistSenha)", 1)
+                oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "(SalvaHistSenha)", 1)
                 GoTo Saida
             End If
         End With
@@ -258,9 +258,9 @@ TrataErro:
         rsAux.Close()
         With oSql
             If .CR_Traduz(lsSQL, False) Then
-                mvarCn.Execute(.CR_SQLGerado, , -1)
+                mvarCn.Execute(.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
             Else
-                oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "(SalvaHistSenha)", 1)
+                oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "(SalvaHistSenha)", 1)
                 GoTo Saida
             End If
         End With
@@ -275,7 +275,7 @@ TrataErro:
                 If .CR_Traduz(lsSQL, False) Then
                     rsAux = mvarCn.Execute(.CR_SQLGerado, , 0)
                 Else
-                    oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "(SalvaHistSenha)", 1)
+                    oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "(SalvaHistSenha)", 1)
                     GoTo Saida
                 End If
             End With
@@ -309,9 +309,9 @@ TrataErro:
                 lsSQL = lsSQL & " AND DataAlteracao <= @" & sDataBase
                 With oSql
                     If .CR_Traduz(lsSQL, False) Then
-                        mvarCn.Execute(.CR_SQLGerado, , -1)
+                        mvarCn.Execute(.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
                     Else
-                        oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "(SalvaHistSenha)", 1)
+                        oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "(SalvaHistSenha)", 1)
                         GoTo Saida
                     End If
                 End With
@@ -324,7 +324,7 @@ Saida:
         rsAux = Nothing
         Exit Sub
 TrataErro:
-        oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "(SalvaHistSenha)", 0)
+        oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "(SalvaHistSenha)", 0)
         Resume Saida
     End Sub
 #End Region

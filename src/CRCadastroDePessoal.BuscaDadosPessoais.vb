@@ -390,7 +390,7 @@ Partial Public Class CRCadastroDePessoal
 ' they held before, so on 2 the set is mixed.
 LBL_Trata_Erro:
         Dim wVarMsg As Short
-        wVarMsg = oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes (MoveDadosPFU)", 0)
+        wVarMsg = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (MoveDadosPFU)", 0)
         mvarRetorno = 2
         Exit Sub
         Resume
@@ -414,7 +414,7 @@ LBL_Trata_Erro:
             ' +-------------------------------------------------------------------
             If Not mvarInicializado Then
                 Dim wVarMsg As Short
-                wVarMsg = oErro.CR_ExibeErros(1005, "", 16, "CRCadPes (BuscaDadosPessoais)", 1)
+                wVarMsg = oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (BuscaDadosPessoais)", 1)
                 mvarRetorno = 2
                 Exit Sub
             End If
@@ -423,7 +423,7 @@ LBL_Trata_Erro:
             ' +-------------------------------------------------------------------
             If mvarCodEmpresa = "" Then
                 Dim wVarMsg As Short
-                wVarMsg = oErro.CR_ExibeErros(557, "", 16, "CRCadPes (BuscaDadosPessoais)", 1)
+                wVarMsg = oErro.CR_ExibeErros(557, "", vbCritical, "CRCadPes (BuscaDadosPessoais)", 1)
                 mvarRetorno = 2
                 Exit Sub
             End If
@@ -432,7 +432,7 @@ LBL_Trata_Erro:
             ' +-------------------------------------------------------------------
             If mvarCodPessoa < 1 Then
                 Dim wVarMsg As Short
-                wVarMsg = oErro.CR_ExibeErros(1034, "", 16, "CRCadPes (BuscaDadosPessoais)", 1)
+                wVarMsg = oErro.CR_ExibeErros(1034, "", vbCritical, "CRCadPes (BuscaDadosPessoais)", 1)
                 mvarRetorno = 2
                 Exit Sub
             End If
@@ -508,7 +508,7 @@ LBL_Trata_Erro:
                     Dim wVarMsg As Short
                     ' The generated SQL is appended to the message so the failing statement is
                     ' shown with error 1019.
-                    wVarMsg = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (BuscaDadosPessoais)", 0)
+                    wVarMsg = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (BuscaDadosPessoais)", 0)
                     mvarRetorno = 2
                     Exit Sub
                 End If
@@ -536,7 +536,7 @@ LBL_Fechar:
 
 LBL_Trata_Erro:
         Dim wVarMsg_ As Short
-        wVarMsg_ = oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes (BuscaDadosPessoais)", 0)
+        wVarMsg_ = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (BuscaDadosPessoais)", 0)
         mvarRetorno = 2
         ' Resume clears the error state before leaving, with mvarRetorno already set to 2.
         Resume LBL_Fechar

@@ -22,7 +22,7 @@ Partial Public Class CRCadastroDePessoal
         s = s & " FROM PESSOA_PESS"
         oSql = CRCPesLib.oSql
         If Not oSql.CR_Traduz(s, False) Then
-            iRetorno = oErro.CR_ExibeErros(1019, oSql.CR_MsgErro & Chr(13) & Chr(10) & oSql.CR_SQLGerado, vbCritical, "CRCadPes (GeraIUP)", 1)
+            iRetorno = oErro.CR_ExibeErros(1019, oSql.CR_MsgErro & vbCrLf & oSql.CR_SQLGerado, vbCritical, "CRCadPes (GeraIUP)", 1)
             GoTo Volta
         End If
         dset = mvarCn.Execute(oSql.CR_SQLGerado, , 0)
@@ -43,7 +43,7 @@ Partial Public Class CRCadastroDePessoal
         s = "SELECT * FROM CONTROLE_GLOBAL"
         oSql = CRCPesLib.oSql
         If Not oSql.CR_Traduz(s, False) Then
-            iRetorno = oErro.CR_ExibeErros(1019, oSql.CR_MsgErro & Chr(13) & Chr(10) & oSql.CR_SQLGerado, vbCritical, "CRCadPes (GeraIUP)", 1)
+            iRetorno = oErro.CR_ExibeErros(1019, oSql.CR_MsgErro & vbCrLf & oSql.CR_SQLGerado, vbCritical, "CRCadPes (GeraIUP)", 1)
             GoTo Volta
         End If
         dset = mvarCn.Execute(oSql.CR_SQLGerado, , 0)
@@ -64,7 +64,7 @@ Partial Public Class CRCadastroDePessoal
             s = s & " SET ctlUltColab = %" & iNovoNro
             oSql = CRCPesLib.oSql
             If Not oSql.CR_Traduz(s, False) Then
-                iRetorno = oErro.CR_ExibeErros(1019, oSql.CR_MsgErro & Chr(13) & Chr(10) & oSql.CR_SQLGerado, vbCritical, "CRCadPes (GeraIUP)", 1)
+                iRetorno = oErro.CR_ExibeErros(1019, oSql.CR_MsgErro & vbCrLf & oSql.CR_SQLGerado, vbCritical, "CRCadPes (GeraIUP)", 1)
                 GoTo Volta
             End If
             mvarCn.Execute(oSql.CR_SQLGerado)

@@ -23,26 +23,26 @@ Partial Public Class CRCadastroDePessoal
         If Not mvarInicializado Then
             'SGBD não conectado
 
-            Call oErro.CR_ExibeErros(1005, "", 16, "CRCadPes (GetProxMatricula)", 1)
+            Call oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (GetProxMatricula)", 1)
             Exit Function
         End If
 
         If mvarCodEmpresa = "" Then
             'faltou definir o código da empresa
-            Call oErro.CR_ExibeErros(557, "", 16, "CRCadPes (GetProxMatricula)", 1)
+            Call oErro.CR_ExibeErros(557, "", vbCritical, "CRCadPes (GetProxMatricula)", 1)
             Exit Function
         End If
 
         'verifica se nome extenso está vazio
         If mvarNomeExtenso = "" Then
             'não definiu o nome extenso do participante
-            Call oErro.CR_ExibeErros(14, "", 16, "CRCadPes (GetProxMatricula)", 1)
+            Call oErro.CR_ExibeErros(14, "", vbCritical, "CRCadPes (GetProxMatricula)", 1)
             Exit Function
         End If
 
         If Not pAutomatica Then 'o usuário definiu a matrícula
             If pNovaMatricula < 1 Then
-                Call oErro.CR_ExibeErros(466, "", 16, "CRCadPes (GetProxMatricula)", 1)
+                Call oErro.CR_ExibeErros(466, "", vbCritical, "CRCadPes (GetProxMatricula)", 1)
                 GoTo Sair_Proc
             End If
 
@@ -85,13 +85,13 @@ Partial Public Class CRCadastroDePessoal
                 If .CR_Traduz(Sql, False) Then
                     rs = Me.mvarCn.Execute(.CR_SQLGerado, , 0)
                 Else
-                    Call oErro.CR_ExibeErros(1019, .CR_MsgErro & Chr(13) & Chr(10) & .CR_SQLGerado, 16, "CRCadPes (GetProxMatricula)", 1)
+                    Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (GetProxMatricula)", 1)
                     GoTo Sair_Proc
                 End If
             End With
 
             If Not rs.EOF Then 'a matrícula já existe
-                Call oErro.CR_ExibeErros(686, "", 16, "CRCadPes (GetProxMatricula)", 1)
+                Call oErro.CR_ExibeErros(686, "", vbCritical, "CRCadPes (GetProxMatricula)", 1)
                 rs.Close()
                 GoTo Sair_Proc
             End If
@@ -139,7 +139,7 @@ Partial Public Class CRCadastroDePessoal
                 If .CR_Traduz(Sql, False) Then
                     rs = Me.mvarCn.Execute(.CR_SQLGerado, , 0)
                 Else
-                    Call oErro.CR_ExibeErros(1019, .CR_MsgErro & Chr(13) & Chr(10) & .CR_SQLGerado, 16, "CRCadPes (GetProxMatricula)", 1)
+                    Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (GetProxMatricula)", 1)
                     GoTo Sair_Proc
                 End If
             End With
@@ -189,7 +189,7 @@ Partial Public Class CRCadastroDePessoal
             If .CR_Traduz(Sql, False) Then
                 Me.mvarCn.Execute(.CR_SQLGerado)
             Else
-                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & Chr(13) & Chr(10) & .CR_SQLGerado, 16, "CRCadPes (GetProxMatricula)", 1)
+                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (GetProxMatricula)", 1)
                 GoTo Erro_DB
             End If
         End With
@@ -217,7 +217,7 @@ Partial Public Class CRCadastroDePessoal
             If .CR_Traduz(Sql, False) Then
                 Me.mvarCn.Execute(.CR_SQLGerado)
             Else
-                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & Chr(13) & Chr(10) & .CR_SQLGerado, 16, "CRCadPes (GetProxMatricula)", 1)
+                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (GetProxMatricula)", 1)
                 GoTo Erro_DB
             End If
         End With
@@ -233,7 +233,7 @@ Partial Public Class CRCadastroDePessoal
             If .CR_Traduz(Sql, False) Then
                 Me.mvarCn.Execute(.CR_SQLGerado)
             Else
-                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & Chr(13) & Chr(10) & .CR_SQLGerado, 16, "CRCadPes (GetProxMatricula)", 1)
+                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (GetProxMatricula)", 1)
                 GoTo Erro_DB
             End If
         End With
@@ -245,7 +245,7 @@ Partial Public Class CRCadastroDePessoal
             If .CR_Traduz(Sql, False) Then
                 Me.mvarCn.Execute(.CR_SQLGerado)
             Else
-                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & Chr(13) & Chr(10) & .CR_SQLGerado, 16, "CRCadPes (GetProxMatricula)", 1)
+                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (GetProxMatricula)", 1)
                 GoTo Erro_DB
             End If
         End With
@@ -259,7 +259,7 @@ Partial Public Class CRCadastroDePessoal
                 If .CR_Traduz(Sql, False) Then
                     Me.mvarCn.Execute(.CR_SQLGerado)
                 Else
-                    Call oErro.CR_ExibeErros(1019, .CR_MsgErro & Chr(13) & Chr(10) & .CR_SQLGerado, 16, "CRCadPes (GetProxMatricula)", 1)
+                    Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (GetProxMatricula)", 1)
                     GoTo Erro_DB
                 End If
             End With
@@ -277,7 +277,7 @@ Sair_Proc:
 Erro_Proc:
         CR_GetProxMatricula = -1
 
-        Call oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes (GetProxMatricula)", 0)
+        Call oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (GetProxMatricula)", 0)
 
         If TRAN_Inicializada Then mvarCn.RollbackTrans()
         TRAN_Inicializada = False
@@ -302,10 +302,10 @@ Erro_DB:
         mvarInicializado = False
 
         If Trim(Me.mvarConectStr) = "" Then
-            Call oErro.CR_ExibeErros(1023, "", 16, "CRCadPes (Inicialização)", 1)
+            Call oErro.CR_ExibeErros(1023, "", vbCritical, "CRCadPes (Inicialização)", 1)
         ElseIf Me.mvarDBClasse = -1 Then
             'a propriedade DBClasse não foi definida
-            Call oErro.CR_ExibeErros(1003, "", 16, "CRCadPes (Inicialização)", 1)
+            Call oErro.CR_ExibeErros(1003, "", vbCritical, "CRCadPes (Inicialização)", 1)
         Else
 
             Me.mvarCn = New Connection                                     'cria uma conexão ao SGBD
@@ -334,7 +334,7 @@ Sair_Inicializa:
         Exit Function
 
 Erro_Inicializa:
-        Call oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes: Inicialização", 0)
+        Call oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes: Inicialização", 0)
         mvarInicializado = False
         Resume Sair_Inicializa
 

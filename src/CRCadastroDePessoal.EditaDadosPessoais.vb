@@ -30,14 +30,14 @@ Partial Public Class CRCadastroDePessoal
         ' This is checked before oSql or mvarCn is touched. Nothing is open yet, so returning
         ' directly is enough.
         If mvarInicializado = False Then
-            Call oErro.CR_ExibeErros(1005, "", 16, "CRCadPes (EditaDadosPessoais)", 1)
+            Call oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (EditaDadosPessoais)", 1)
             mvarRetorno = 2
             Exit Sub
         End If
 
         ' Zero and negative codes are refused before any query is built.
         If mvarCodPessoa < 1 Then
-            Call oErro.CR_ExibeErros(1034, "", 16, "CRCadPes (EditaDadosPessoais)", 1)
+            Call oErro.CR_ExibeErros(1034, "", vbCritical, "CRCadPes (EditaDadosPessoais)", 1)
             mvarRetorno = 2
             Exit Sub
         End If
@@ -75,7 +75,7 @@ Partial Public Class CRCadastroDePessoal
             If .CR_Traduz(pSQL, False) Then
                 pRD = mvarCn.Execute(.CR_SQLGerado, , 0)
             Else
-                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (EditaDadosPessoais)", 0)
+                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosPessoais)", 0)
                 mvarRetorno = 2
                 GoTo Sair
             End If
@@ -84,7 +84,7 @@ Partial Public Class CRCadastroDePessoal
         ' Person not found: error 45 is shown and 2 is returned. No transaction was begun, so Sair
         ' only drops the recordset.
         If pRD.EOF Then
-            Call oErro.CR_ExibeErros(45, "", 16, "CRCadPes (EditaDadosPessoais)", 1)
+            Call oErro.CR_ExibeErros(45, "", vbCritical, "CRCadPes (EditaDadosPessoais)", 1)
             mvarRetorno = 2
         Else
             ' Only the emptiness of the lookup was needed, so the recordset is closed before the
@@ -176,9 +176,9 @@ Partial Public Class CRCadastroDePessoal
                     ' If Execute fails it raises a runtime error and goes to Erro_Inesperado. If
                     ' the translation is rejected, the code jumps to Erro_SQL. Both paths roll
                     ' back.
-                    mvarCn.Execute(.CR_SQLGerado, , -1)
+                    mvarCn.Execute(.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
                 Else
-                    Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (EditaDadosPessoais)", 0)
+                    Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosPessoais)", 0)
                     mvarRetorno = 2
                     GoTo Erro_SQL
                 End If
@@ -192,9 +192,9 @@ Partial Public Class CRCadastroDePessoal
             pSQL = pSQL & "] WHERE mteCodPessoa=%" & CStr(mvarCodPessoa)
             With oSql
                 If .CR_Traduz(pSQL, False) Then
-                    mvarCn.Execute(.CR_SQLGerado, , -1)
+                    mvarCn.Execute(.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
                 Else
-                    Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (EditaDadosPessoais)", 0)
+                    Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosPessoais)", 0)
                     mvarRetorno = 2
                     GoTo Erro_SQL
                 End If
@@ -420,9 +420,9 @@ Partial Public Class CRCadastroDePessoal
 
                 With oSql
                     If .CR_Traduz(pSQL, False) Then
-                        mvarCn.Execute(.CR_SQLGerado, , -1)
+                        mvarCn.Execute(.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
                     Else
-                        Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (EditaDadosPessoais)", 1)
+                        Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosPessoais)", 1)
                         mvarRetorno = 2
                         GoTo Erro_SQL
                     End If
@@ -445,9 +445,9 @@ Partial Public Class CRCadastroDePessoal
 
                 With oSql
                     If .CR_Traduz(pSQL, False) Then
-                        mvarCn.Execute(.CR_SQLGerado, , -1)
+                        mvarCn.Execute(.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
                     Else
-                        Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (EditaDadosPessoais)", 1)
+                        Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosPessoais)", 1)
                         mvarRetorno = 2
                         GoTo Erro_SQL
                     End If
@@ -467,7 +467,7 @@ Partial Public Class CRCadastroDePessoal
                             ' only clears pRD.
                             mvarDset = mvarCn.Execute(.CR_SQLGerado, , 0)
                         Else
-                            Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (EditaDadosPessoais)", 0)
+                            Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosPessoais)", 0)
                             mvarRetorno = 2
                             GoTo Erro_SQL
                         End If
@@ -480,9 +480,9 @@ Partial Public Class CRCadastroDePessoal
                         pSQL = pSQL & "(%" & mvarCodPessoa & ")"
                         With oSql
                             If .CR_Traduz(pSQL, False) Then
-                                mvarCn.Execute(.CR_SQLGerado, , -1)
+                                mvarCn.Execute(.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
                             Else
-                                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (EditaDadosPessoais)", 1)
+                                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosPessoais)", 1)
                                 mvarRetorno = 2
                                 GoTo Erro_SQL
                             End If
@@ -520,9 +520,9 @@ Partial Public Class CRCadastroDePessoal
 
                     With oSql
                         If .CR_Traduz(pSQL, False) Then
-                            mvarCn.Execute(.CR_SQLGerado, , -1)
+                            mvarCn.Execute(.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
                         Else
-                            Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (EditaDadosPessoais)", 1)
+                            Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosPessoais)", 1)
                             mvarRetorno = 2
                             GoTo Erro_SQL
                         End If
@@ -550,7 +550,7 @@ Sair:
 
 ' Shows the runtime error, rolls back if a transaction is open, returns 2 and leaves through Sair.
 Erro_Inesperado:
-        Call oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes (EditaDadosPessoais)", 0)
+        Call oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (EditaDadosPessoais)", 0)
         If pExistePessoaCommit = True Then
             mvarCn.RollbackTrans()
         End If

@@ -18,13 +18,13 @@ Partial Public Class CRCadastroDePessoal
         CR_BuscaFoto = ""
 
         If Not mvarInicializado Then
-            lRetorno = oErro.CR_ExibeErros(1005, "", 16, "CRCadPes (BuscaFoto)", 1)
+            lRetorno = oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (BuscaFoto)", 1)
 
         ElseIf mvarCodPessoa < 1 Then
-            lRetorno = oErro.CR_ExibeErros(1034, "", 16, "CRCadPes (BuscaFoto)", 1)
+            lRetorno = oErro.CR_ExibeErros(1034, "", vbCritical, "CRCadPes (BuscaFoto)", 1)
 
         ElseIf Trim(mvarTmpPath) = "" Then
-            lRetorno = oErro.CR_ExibeErros(1035, "", 16, "CRCadPes (BuscaFoto)", 1)
+            lRetorno = oErro.CR_ExibeErros(1035, "", vbCritical, "CRCadPes (BuscaFoto)", 1)
         Else
             If Right(mvarTmpPath, 1) <> "\" Then
                 mvarTmpPath = mvarTmpPath & "\"
@@ -36,7 +36,7 @@ Partial Public Class CRCadastroDePessoal
                 If .CR_Traduz(Cmd, False) Then
                     rdTmp = mvarCn.Execute(.CR_SQLGerado, , 1)
                 Else
-                    lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (BuscaFoto)", 1)
+                    lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (BuscaFoto)", 1)
                     Exit Function
                 End If
             End With
@@ -74,7 +74,7 @@ ExitProc:
 
 TrataErro:
 
-        lRetorno = oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes (BuscaFoto)", 0)
+        lRetorno = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (BuscaFoto)", 0)
         CR_BuscaFoto = ""
         Resume ExitProc
 
@@ -90,11 +90,11 @@ TrataErro:
         Cmd = ""
 
         If Not mvarInicializado Then
-            lRetorno = oErro.CR_ExibeErros(1005, "", 16, "CRCadPes (AtualizaSituacao)", 1)
+            lRetorno = oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (AtualizaSituacao)", 1)
             mvarRetorno = 2
             Exit Sub
         ElseIf mvarCodEmpresa = "" Then
-            lRetorno = oErro.CR_ExibeErros(557, "", 16, "CRCadPes (AtualizaSituacao)", 1)
+            lRetorno = oErro.CR_ExibeErros(557, "", vbCritical, "CRCadPes (AtualizaSituacao)", 1)
             mvarRetorno = 2
             Exit Sub
         End If
@@ -119,7 +119,7 @@ TrataErro:
             If .CR_Traduz(Cmd, False) Then
                 mvarCn.Execute(.CR_SQLGerado)
             Else
-                lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (AtualizaSituacao)", 1)
+                lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AtualizaSituacao)", 1)
                 mvarCn.RollbackTrans()
                 mvarRetorno = 2
                 Exit Sub
@@ -134,7 +134,7 @@ TrataErro:
                 If .CR_Traduz(Cmd, False) Then
                     mvarCn.Execute(.CR_SQLGerado)
                 Else
-                    lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (AtualizaSituacao)", 1)
+                    lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AtualizaSituacao)", 1)
                     mvarCn.RollbackTrans()
                     mvarRetorno = 2
                     Exit Sub
@@ -150,7 +150,7 @@ TrataErro:
                 If .CR_Traduz(Cmd, False) Then
                     mvarDset = mvarCn.Execute(.CR_SQLGerado, , 0)
                 Else
-                    lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (AtualizaSituacao)", 1)
+                    lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AtualizaSituacao)", 1)
                     mvarCn.RollbackTrans()
                     mvarRetorno = 2
                     Exit Sub
@@ -165,7 +165,7 @@ TrataErro:
                     If .CR_Traduz(Cmd, False) Then
                         mvarCn.Execute(.CR_SQLGerado)
                     Else
-                        lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (AtualizaSituacao)", 1)
+                        lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AtualizaSituacao)", 1)
                         mvarCn.RollbackTrans()
                         mvarRetorno = 2
                         Exit Sub
@@ -183,7 +183,7 @@ ExitProc:
 
 TrataErro:
 
-        lRetorno = oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes (AtualizaSituacao)", 0)
+        lRetorno = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (AtualizaSituacao)", 0)
         mvarCn.RollbackTrans()
         mvarRetorno = 2
         Resume ExitProc
@@ -201,13 +201,13 @@ TrataErro:
 		
 		If Not mvarInicializado Then
 			
-			lRetorno = oErro.CR_ExibeErros(1005, "", 16, "CRCadPes (AlteraTipoPessoa)", 1)
+			lRetorno = oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (AlteraTipoPessoa)", 1)
 			mvarRetorno = 2
 			Exit Sub
 			
 		ElseIf mvarCodEmpresa = "" Then 
 			
-			lRetorno = oErro.CR_ExibeErros(557, "", 16, "CRCadPes (AlteraTipoPessoa)", 1)
+			lRetorno = oErro.CR_ExibeErros(557, "", vbCritical, "CRCadPes (AlteraTipoPessoa)", 1)
 			mvarRetorno = 2
 			Exit Sub
 			
@@ -221,7 +221,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (AlteraTipoPessoa)", 1)
+				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AlteraTipoPessoa)", 1)
 				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
@@ -251,7 +251,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (AlteraTipoPessoa)", 1)
+				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AlteraTipoPessoa)", 1)
 				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
@@ -266,7 +266,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (AlteraTipoPessoa)", 1)
+				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AlteraTipoPessoa)", 1)
 				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
@@ -282,7 +282,7 @@ ExitProc:
 		
 TrataErro: 
 		
-		lRetorno = oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes (AlteraTipoPessoa)", 1)
+		lRetorno = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (AlteraTipoPessoa)", 1)
 		mvarCn.RollbackTrans()
 		mvarRetorno = 2
 		Resume ExitProc
@@ -300,13 +300,13 @@ TrataErro:
 		
 		If Not mvarInicializado Then
 			
-			lRetorno = oErro.CR_ExibeErros(1005, "", 16, "CRCadPes (BuscaPessoa)", 1)
+			lRetorno = oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (BuscaPessoa)", 1)
 			mvarRetorno = 2
 			Exit Sub
 			
 		ElseIf mvarCodPessoa < 1 Then 
 			
-			lRetorno = oErro.CR_ExibeErros(1034, "", 16, "CRCadPes (BuscaPessoa)", 1)
+			lRetorno = oErro.CR_ExibeErros(1034, "", vbCritical, "CRCadPes (BuscaPessoa)", 1)
 			mvarRetorno = 2
 			Exit Sub
 			
@@ -323,7 +323,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarDset = mvarCn.Execute(.CR_SQLGerado, , 0)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (BuscaPessoa)", 1)
+				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (BuscaPessoa)", 1)
 				mvarRetorno = 2
 				Exit Sub
 			End If
@@ -345,7 +345,7 @@ ExitProc:
 		
 TrataErro: 
 		
-		lRetorno = oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes (BuscaPessoa)", 0)
+		lRetorno = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (BuscaPessoa)", 0)
 		mvarRetorno = 2
 		
 	End Sub
@@ -360,15 +360,15 @@ TrataErro:
 		Cmd = ""
 		
 		If Not mvarInicializado Then
-			lRetorno = oErro.CR_ExibeErros(1005, "", 16, "CRCadPes (RemoveMatricula)", 1)
+			lRetorno = oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (RemoveMatricula)", 1)
 			mvarRetorno = 2
 			Exit Sub
 		ElseIf pNovaMatricula < 1 Then 
-			lRetorno = oErro.CR_ExibeErros(313, "", 16, "CRCadPes (RemoveMatricula)", 1)
+			lRetorno = oErro.CR_ExibeErros(313, "", vbCritical, "CRCadPes (RemoveMatricula)", 1)
 			mvarRetorno = 2
 			Exit Sub
 		ElseIf pCodPessoa < 1 Then 
-			lRetorno = oErro.CR_ExibeErros(1034, "", 16, "CRCadPes (RemoveMatricula)", 1)
+			lRetorno = oErro.CR_ExibeErros(1034, "", vbCritical, "CRCadPes (RemoveMatricula)", 1)
 			mvarRetorno = 2
 			Exit Sub
 		End If
@@ -391,7 +391,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (RemoveMatricula)", 1)
+				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
 				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
@@ -403,7 +403,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (RemoveMatricula)", 1)
+				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
 				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
@@ -419,7 +419,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (RemoveMatricula)", 1)
+				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
 				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
@@ -431,7 +431,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (RemoveMatricula)", 1)
+				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
 				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
@@ -444,7 +444,7 @@ TrataErro:
 				If .CR_Traduz(Cmd, False) Then
 					mvarCn.Execute(.CR_SQLGerado)
 				Else
-					lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (RemoveMatricula)", 1)
+					lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
 					mvarCn.RollbackTrans()
 					mvarRetorno = 2
 					Exit Sub
@@ -457,7 +457,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (RemoveMatricula)", 1)
+				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
 				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
@@ -469,7 +469,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (RemoveMatricula)", 1)
+				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
 				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
@@ -483,7 +483,7 @@ TrataErro:
 		
 TrataErro: 
 		
-		lRetorno = oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes (RemoveMatricula)", 0)
+		lRetorno = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (RemoveMatricula)", 0)
 		Resume ExitProc
 		
 ExitProc: 

@@ -834,7 +834,7 @@ SubErro:
         ' The error number and description go to oErro.CR_ExibeErros with this routine's name as
         ' the source. The routine then returns 2 instead of raising, so callers learn of the
         ' failure only through mvarRetorno.
-        Call oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes (MoveDadosPFF)", 0)
+        Call oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (MoveDadosPFF)", 0)
         mvarRetorno = 2
         Exit Sub
         Resume

@@ -587,7 +587,7 @@ Partial Public Class CRCadastroDePessoal
 CR_ErroLabel: 
 		Dim vbRetorno As Short
 		
-		vbRetorno = CRCPesLib.oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes (MoveDadosPFI)", 0)
+		vbRetorno = CRCPesLib.oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (MoveDadosPFI)", 0)
 		mvarRetorno = 2
 		Exit Sub
 		Resume

@@ -702,13 +702,13 @@ Partial Public Class CRCadastroDePessoal
         lRs = Nothing
 
         If Not mvarInicializado Then
-            Call oErro.CR_ExibeErros(1005, "", 16, "CRCadPes(Atualiza Multicontrato)", 1)
+            Call oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes(Atualiza Multicontrato)", 1)
             mvarRetorno = 2
             Exit Sub
         End If
 
         If mvarCodEmpresa = "" Then
-            Call oErro.CR_ExibeErros(557, "", 16, "CRCadPes(Atualiza Multicontrato)", 1)
+            Call oErro.CR_ExibeErros(557, "", vbCritical, "CRCadPes(Atualiza Multicontrato)", 1)
             mvarRetorno = 2
             Exit Sub
         End If
@@ -722,7 +722,7 @@ Partial Public Class CRCadastroDePessoal
                 If .CR_Traduz(lSQL, False) Then
                     lRs = mvarCn.Execute(.CR_SQLGerado, , 0)
                 Else
-                    Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes(Atualiza Multicontrato)", 1)
+                    Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes(Atualiza Multicontrato)", 1)
                     mvarRetorno = 2
                     GoTo SaidaDaFuncao
                 End If
@@ -748,7 +748,7 @@ Partial Public Class CRCadastroDePessoal
                     If .CR_Traduz(lSQL, False) Then
                         mvarCn.Execute(.CR_SQLGerado)
                     Else
-                        Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes(Atualiza Multicontrato)", 1)
+                        Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes(Atualiza Multicontrato)", 1)
                         GoTo Fim
                     End If
                 End With
@@ -770,7 +770,7 @@ Partial Public Class CRCadastroDePessoal
                 If .CR_Traduz(lSQL, False) Then
                     mvarCn.Execute(.CR_SQLGerado)
                 Else
-                    Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes(Atualiza Multicontrato)", 1)
+                    Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes(Atualiza Multicontrato)", 1)
                     GoTo Fim
                 End If
             End With
@@ -790,7 +790,7 @@ SaidaDaFuncao:
 
         Exit Sub
 vError:
-        Call oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes(Atualiza Multicontrato)", 0)
+        Call oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes(Atualiza Multicontrato)", 0)
         If lAborta Then
             mvarCn.RollbackTrans()
         End If
@@ -820,13 +820,13 @@ Fim:
         On Error GoTo vError
 
         If Not mvarInicializado Then
-            Call oErro.CR_ExibeErros(1005, "", 16, "CRCadPes (Admite)", 1)
+            Call oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (Admite)", 1)
             mvarRetorno = 2
             Exit Sub
         End If
 
         If mvarCodEmpresa = "" Then
-            Call oErro.CR_ExibeErros(557, "", 16, "CRCadPes (Admite)", 1)
+            Call oErro.CR_ExibeErros(557, "", vbCritical, "CRCadPes (Admite)", 1)
             mvarRetorno = 2
             Exit Sub
         End If
@@ -841,7 +841,7 @@ Fim:
             If .CR_Traduz(lSQL, False) Then
                 mvarCn.Execute(.CR_SQLGerado)
             Else
-                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (Admite)", 1)
+                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (Admite)", 1)
                 mvarCn.RollbackTrans()
                 mvarRetorno = 2
                 Exit Sub
@@ -878,7 +878,7 @@ Fim:
             If .CR_Traduz(lSQL, False) Then
                 mvarCn.Execute(.CR_SQLGerado)
             Else
-                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (Admite)", 1)
+                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (Admite)", 1)
                 mvarCn.RollbackTrans()
                 mvarRetorno = 2
                 Exit Sub
@@ -905,7 +905,7 @@ Fim:
             If .CR_Traduz(lSQL, False) Then
                 mvarCn.Execute(.CR_SQLGerado)
             Else
-                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "CRCadPes (Admite)", 1)
+                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (Admite)", 1)
                 mvarCn.RollbackTrans()
                 mvarRetorno = 2
                 Exit Sub
@@ -919,7 +919,7 @@ Fim:
 SaidaDaFuncao:
         Exit Sub
 vError:
-        Call oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes (Admite)", 0)
+        Call oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (Admite)", 0)
         mvarCn.RollbackTrans()
         mvarRetorno = 2
         Resume SaidaDaFuncao
@@ -941,7 +941,7 @@ vError:
         CR_PesquisaCPF = -1
 
         If Not mvarInicializado Then
-            Call oErro.CR_ExibeErros(1005, "", 16, "CRCadPes (PesquisaCPF)", 1)
+            Call oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (PesquisaCPF)", 1)
             Exit Function
         End If
 
@@ -954,7 +954,7 @@ vError:
             If .CR_Traduz(lSQL, False) Then
                 lRs = mvarCn.Execute(.CR_SQLGerado, , 0)
             Else
-                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (PesquisaCPF)", 1)
+                Call oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (PesquisaCPF)", 1)
                 Exit Function
             End If
         End With
@@ -979,7 +979,7 @@ SaidaDaFuncao:
         lRs = Nothing
         Exit Function
 vError:
-        Call oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes (PesquisaCPF)", 0)
+        Call oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (PesquisaCPF)", 0)
         CR_PesquisaCPF = -1
         Resume SaidaDaFuncao
     End Function

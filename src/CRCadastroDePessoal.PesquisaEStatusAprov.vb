@@ -28,7 +28,7 @@ Partial Public Class CRCadastroDePessoal
 		'Monta query
 		If Not pAutomatica Then 
 			If mvarMatrExterna < 1 Then 
-				ErrorReturn = oErro.CR_ExibeErros(466, "", 16, "CRCadPes (PesquisaMatricula)", 1)
+				ErrorReturn = oErro.CR_ExibeErros(466, "", vbCritical, "CRCadPes (PesquisaMatricula)", 1)
 				GoTo Fim
 			End If
 			If mvarCodEspAgrupMatr = "" Then
@@ -67,7 +67,7 @@ Partial Public Class CRCadastroDePessoal
 				If .CR_Traduz(vSQL, False) Then 
 					lResult = mvarCn.Execute(.CR_SQLGerado, , 0)
 				Else
-					ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (PesquisaMatricula)", 1)
+					ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (PesquisaMatricula)", 1)
 					GoTo Fim
 				End If
 			End With
@@ -112,7 +112,7 @@ Partial Public Class CRCadastroDePessoal
 				If .CR_Traduz(vSQL, False) Then 
 					lResult = mvarCn.Execute(.CR_SQLGerado, , 0)
 				Else
-					ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (PesquisaMatricula)", 1)
+					ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (PesquisaMatricula)", 1)
 					GoTo Fim
 				End If
 			End With
@@ -135,7 +135,7 @@ Fim:
 		Exit Function
 		
 Trata_Erro: 
-		ErrorReturn = oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes (PesquisaMatricula)", 0)
+		ErrorReturn = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (PesquisaMatricula)", 0)
 		Resume Fim
 	End Function
 	
@@ -155,13 +155,13 @@ Trata_Erro:
 			On Error GoTo Trata_Erro
 			
 			If Not mvarInicializado Then 
-				ErrorReturn = oErro.CR_ExibeErros(1005, "", 16, "CRCadPes (StatusAprov)", 1)
+				ErrorReturn = oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (StatusAprov)", 1)
 				mvarRetorno = 2
 				Exit Sub
 			End If
 			
 			If mvarCodEmpresa = "" Then 
-				ErrorReturn = oErro.CR_ExibeErros(557, "", 16, "CRCadPes (StatusAprov)", 1)
+				ErrorReturn = oErro.CR_ExibeErros(557, "", vbCritical, "CRCadPes (StatusAprov)", 1)
 				mvarRetorno = 2
 				Exit Sub
 			End If
@@ -174,9 +174,9 @@ Trata_Erro:
 			vSQL = vSQL & " WHERE mteCodPessoa =%" & mvarCodPessoa
 			With oSql
 				If .CR_Traduz(vSQL, False) Then 
-					mvarCn.Execute(.CR_SQLGerado, , -1)
+					mvarCn.Execute(.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
 				Else
-					ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (StatusAprov)", 1)
+					ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (StatusAprov)", 1)
 					mvarCn.RollbackTrans()
 					mvarRetorno = 2
 					Exit Sub
@@ -204,9 +204,9 @@ Trata_Erro:
 			vSQL = vSQL & ",$[1], NULL)"
 			With oSql
 				If .CR_Traduz(vSQL, False) Then 
-					mvarCn.Execute(.CR_SQLGerado, , -1)
+					mvarCn.Execute(.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
 				Else
-					ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (StatusAprov)", 1)
+					ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (StatusAprov)", 1)
 					mvarCn.RollbackTrans()
 					mvarRetorno = 2
 					Exit Sub
@@ -224,9 +224,9 @@ Trata_Erro:
 	        vSQL = vSQL & " pesCodPessoa =%" & mvarCodPessoa
 	        With oSql
 	            If .CR_Traduz(vSQL, False) Then
-	                mvarCn.Execute(.CR_SQLGerado, , -1)
+	                mvarCn.Execute(.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
 	            Else
-	                ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (StatusAprov)", 1)
+	                ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (StatusAprov)", 1)
 	                mvarCn.RollbackTrans()
 	                mvarRetorno = 2
 	                Exit Sub
@@ -243,7 +243,7 @@ Fim:
 			Exit Sub
 			
 Trata_Erro: 
-			ErrorReturn = oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes (StatusAprov)", 0)
+			ErrorReturn = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (StatusAprov)", 0)
 			mvarCn.RollbackTrans()
 			mvarRetorno = 2
 			
@@ -274,7 +274,7 @@ Trata_Erro:
 			vSQL = ""
 			
 			If Not mvarInicializado Then 
-				ErrorReturn = oErro.CR_ExibeErros(1005, "", 16, "CRCadPes (VerificaCadastro)", 1)
+				ErrorReturn = oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (VerificaCadastro)", 1)
 				GoTo Fim
 			End If
 			
@@ -301,7 +301,7 @@ Trata_Erro:
 				If .CR_Traduz(vSQL, False) Then 
 					rs = mvarCn.Execute(.CR_SQLGerado, , 0)
 				Else
-					ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "CRCadPes (VerificaCadastro)", 1)
+					ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (VerificaCadastro)", 1)
 					GoTo Fim
 				End If
 			End With
@@ -332,7 +332,7 @@ Fim:
 			Exit Function
 			
 Trata_Erro: 
-			ErrorReturn = oErro.CR_ExibeErros(Err.Number, Err.Description, 16, "CRCadPes (VerificaCadastro)", 0)
+			ErrorReturn = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (VerificaCadastro)", 0)
 			CR_VerificaCadastro = -1
 			
 			Resume Fim
