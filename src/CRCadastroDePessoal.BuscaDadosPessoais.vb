@@ -389,8 +389,7 @@ Partial Public Class CRCadastroDePessoal
 ' Fields assigned before the failing column keep their new values, and later ones keep whatever
 ' they held before, so on 2 the set is mixed.
 LBL_Trata_Erro:
-        Dim wVarMsg As Short
-        wVarMsg = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (MoveDadosPFU)", 0)
+        oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (MoveDadosPFU)", 0)
         mvarRetorno = 2
         Exit Sub
         Resume
@@ -413,8 +412,7 @@ LBL_Trata_Erro:
             ' | Verifica se a classe foi iniciada
             ' +-------------------------------------------------------------------
             If Not mvarInicializado Then
-                Dim wVarMsg As Short
-                wVarMsg = oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (BuscaDadosPessoais)", 1)
+                oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (BuscaDadosPessoais)", 1)
                 mvarRetorno = 2
                 Exit Sub
             End If
@@ -422,8 +420,7 @@ LBL_Trata_Erro:
             ' | Verifica se a empresa foi especificada
             ' +-------------------------------------------------------------------
             If mvarCodEmpresa = "" Then
-                Dim wVarMsg As Short
-                wVarMsg = oErro.CR_ExibeErros(557, "", vbCritical, "CRCadPes (BuscaDadosPessoais)", 1)
+                oErro.CR_ExibeErros(557, "", vbCritical, "CRCadPes (BuscaDadosPessoais)", 1)
                 mvarRetorno = 2
                 Exit Sub
             End If
@@ -431,8 +428,7 @@ LBL_Trata_Erro:
             ' | Verifica se o cod da pessoa foi informado ( somente se maior que Zero)
             ' +-------------------------------------------------------------------
             If mvarCodPessoa < 1 Then
-                Dim wVarMsg As Short
-                wVarMsg = oErro.CR_ExibeErros(1034, "", vbCritical, "CRCadPes (BuscaDadosPessoais)", 1)
+                oErro.CR_ExibeErros(1034, "", vbCritical, "CRCadPes (BuscaDadosPessoais)", 1)
                 mvarRetorno = 2
                 Exit Sub
             End If
@@ -505,10 +501,9 @@ LBL_Trata_Erro:
                     ' reachable through this field.
                     mvarDset = mvarCn.Execute(.CR_SQLGerado, , 0)
                 Else
-                    Dim wVarMsg As Short
                     ' The generated SQL is appended to the message so the failing statement is
                     ' shown with error 1019.
-                    wVarMsg = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (BuscaDadosPessoais)", 0)
+                    oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (BuscaDadosPessoais)", 0)
                     mvarRetorno = 2
                     Exit Sub
                 End If
@@ -535,8 +530,7 @@ LBL_Fechar:
         Exit Sub
 
 LBL_Trata_Erro:
-        Dim wVarMsg_ As Short
-        wVarMsg_ = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (BuscaDadosPessoais)", 0)
+        oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (BuscaDadosPessoais)", 0)
         mvarRetorno = 2
         ' Resume clears the error state before leaving, with mvarRetorno already set to 2.
         Resume LBL_Fechar

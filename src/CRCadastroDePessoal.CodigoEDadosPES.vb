@@ -11,22 +11,18 @@ Partial Public Class CRCadastroDePessoal
     Private Function fGeraUID() As Integer
         On Error GoTo Trata_Erro
         Dim s As String
-        Dim oSql As CRSql80.CRSql
         Dim iMaxPessoa As Integer
-        Dim iRetorno As Short
         Dim dset As ADODB.Recordset
 
         s = "SELECT Max(pesCodPessoa) AS M "
         ' Set before any query so that every GoTo Volta exit returns -1.
         fGeraUID = -1
         s = s & " FROM PESSOA_PESS"
-        oSql = CRCPesLib.oSql
         If Not oSql.CR_Traduz(s, False) Then
-            iRetorno = oErro.CR_ExibeErros(1019, oSql.CR_MsgErro & vbCrLf & oSql.CR_SQLGerado, vbCritical, "CRCadPes (GeraIUP)", 1)
+            oErro.CR_ExibeErros(1019, oSql.CR_MsgErro & vbCrLf & oSql.CR_SQLGerado, vbCritical, "CRCadPes (GeraIUP)", 1)
             GoTo Volta
         End If
         dset = mvarCn.Execute(oSql.CR_SQLGerado, , 0)
-        oSql = Nothing
         If dset.EOF Then
             iMaxPessoa = 0
         Else
@@ -41,13 +37,11 @@ Partial Public Class CRCadastroDePessoal
         dset.Close()
 
         s = "SELECT * FROM CONTROLE_GLOBAL"
-        oSql = CRCPesLib.oSql
         If Not oSql.CR_Traduz(s, False) Then
-            iRetorno = oErro.CR_ExibeErros(1019, oSql.CR_MsgErro & vbCrLf & oSql.CR_SQLGerado, vbCritical, "CRCadPes (GeraIUP)", 1)
+            oErro.CR_ExibeErros(1019, oSql.CR_MsgErro & vbCrLf & oSql.CR_SQLGerado, vbCritical, "CRCadPes (GeraIUP)", 1)
             GoTo Volta
         End If
         dset = mvarCn.Execute(oSql.CR_SQLGerado, , 0)
-        oSql = Nothing
         Dim iNovoNro As Integer
         ' With no row in CONTROLE_GLOBAL, reading the field at EOF raises an error and the handler
         ' returns -1.
@@ -58,17 +52,15 @@ Partial Public Class CRCadastroDePessoal
         ' ctlUltColab 41 gives 42; a maximum of 41 lets 42 through, while a maximum of 42 raises
         ' error 827, returns -1 and leaves the counter unchanged.
         If iMaxPessoa >= iNovoNro Then
-            iRetorno = oErro.CR_ExibeErros(827, "", vbCritical, "CRCadPes (GeraIUP)", 1)
+            oErro.CR_ExibeErros(827, "", vbCritical, "CRCadPes (GeraIUP)", 1)
         Else
             s = "UPDATE CONTROLE_GLOBAL "
             s = s & " SET ctlUltColab = %" & iNovoNro
-            oSql = CRCPesLib.oSql
             If Not oSql.CR_Traduz(s, False) Then
-                iRetorno = oErro.CR_ExibeErros(1019, oSql.CR_MsgErro & vbCrLf & oSql.CR_SQLGerado, vbCritical, "CRCadPes (GeraIUP)", 1)
+                oErro.CR_ExibeErros(1019, oSql.CR_MsgErro & vbCrLf & oSql.CR_SQLGerado, vbCritical, "CRCadPes (GeraIUP)", 1)
                 GoTo Volta
             End If
             mvarCn.Execute(oSql.CR_SQLGerado)
-            oSql = Nothing
             fGeraUID = iNovoNro
         End If
 Volta:
@@ -76,7 +68,7 @@ Volta:
         Exit Function
 
 Trata_Erro:
-        iRetorno = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (GeraIUP)", 0)
+        oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (GeraIUP)", 0)
         fGeraUID = -1
         Resume Volta
     End Function
@@ -87,7 +79,6 @@ Trata_Erro:
     ''' </summary>
     Private Sub sMoveDadosPES()
         On Error GoTo Trata_Erro
-        Dim iRetorno As Short
 
         If mvarDset Is Nothing Then
             mvarRetorno = 1
@@ -232,7 +223,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        iRetorno = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (MoveDadosPES)", 0)
+        oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (MoveDadosPES)", 0)
         mvarRetorno = 2
         Exit Sub
         Resume

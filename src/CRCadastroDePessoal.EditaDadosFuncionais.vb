@@ -20,7 +20,6 @@ Partial Public Class CRCadastroDePessoal
 		Dim mExistePessoaFis As Boolean
 		Dim mExisteRec As Short
 		
-		Dim Z As Short
 		
 		Dim mEstaNaTransacao As Boolean
 		
@@ -31,14 +30,14 @@ Partial Public Class CRCadastroDePessoal
 		
 		' Returns with mvarRetorno = 2 and no database access if the object was never initialized.
 		If Not mvarInicializado Then
-			Z = CRCPesLib.oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (EditaDadosFuncionais)", 1)
+			CRCPesLib.oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (EditaDadosFuncionais)", 1)
 			mvarRetorno = 2
 			Exit Sub
 		End If
 		
 		' A person code of zero or below is rejected before any query runs.
 		If mvarCodPessoa < 1 Then
-			Z = CRCPesLib.oErro.CR_ExibeErros(1034, "", vbCritical, "CRCadPes (EditaDadosFuncionais)", 1)
+			CRCPesLib.oErro.CR_ExibeErros(1034, "", vbCritical, "CRCadPes (EditaDadosFuncionais)", 1)
 			mvarRetorno = 2
 			Exit Sub
 		End If
@@ -53,7 +52,7 @@ Partial Public Class CRCadastroDePessoal
 		If CRCPesLib.oSql.CR_Traduz(sSql, False) Then
 			R1 = mvarCn.Execute(CRCPesLib.oSql.CR_SQLGerado, , 0)
 		Else
-			Z = CRCPesLib.oErro.CR_ExibeErros(1019, CRCPesLib.oSql.CR_MsgErro & vbCrLf & CRCPesLib.oSql.CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosFuncionais)", 1)
+			CRCPesLib.oErro.CR_ExibeErros(1019, CRCPesLib.oSql.CR_MsgErro & vbCrLf & CRCPesLib.oSql.CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosFuncionais)", 1)
 			mvarRetorno = 2
 			GoTo ReleaseObjects
 		End If
@@ -73,7 +72,7 @@ Partial Public Class CRCadastroDePessoal
 		If CRCPesLib.oSql.CR_Traduz(sSql, False) Then
 			R1 = mvarCn.Execute(CRCPesLib.oSql.CR_SQLGerado, , 0)
 		Else
-			Z = CRCPesLib.oErro.CR_ExibeErros(1019, CRCPesLib.oSql.CR_MsgErro & vbCrLf & CRCPesLib.oSql.CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosFuncionais)", 1)
+			CRCPesLib.oErro.CR_ExibeErros(1019, CRCPesLib.oSql.CR_MsgErro & vbCrLf & CRCPesLib.oSql.CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosFuncionais)", 1)
 			mvarRetorno = 2
 			GoTo ReleaseObjects
 		End If
@@ -301,7 +300,7 @@ Partial Public Class CRCadastroDePessoal
 		If CRCPesLib.oSql.CR_Traduz(sSql, False) Then
 			mvarCn.Execute(CRCPesLib.oSql.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
 		Else
-			Z = CRCPesLib.oErro.CR_ExibeErros(1019, CRCPesLib.oSql.CR_MsgErro & vbCrLf & CRCPesLib.oSql.CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosFuncionais)", 1)
+			CRCPesLib.oErro.CR_ExibeErros(1019, CRCPesLib.oSql.CR_MsgErro & vbCrLf & CRCPesLib.oSql.CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosFuncionais)", 1)
 			MsgBox6(CRCPesLib.oSql.CR_SQLGerado, MsgBoxStyle.Critical, "Sql Gerado")
 			MsgBox6(sSql, MsgBoxStyle.Critical, "Sql Entrada")
 			mvarRetorno = 2
@@ -741,7 +740,7 @@ Partial Public Class CRCadastroDePessoal
 				If CRCPesLib.oSql.CR_Traduz(sSql, False) Then
 					mvarCn.Execute(CRCPesLib.oSql.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
 				Else
-					Z = CRCPesLib.oErro.CR_ExibeErros(1019, CRCPesLib.oSql.CR_MsgErro & vbCrLf & CRCPesLib.oSql.CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosFuncionais)", 1)
+					CRCPesLib.oErro.CR_ExibeErros(1019, CRCPesLib.oSql.CR_MsgErro & vbCrLf & CRCPesLib.oSql.CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosFuncionais)", 1)
 					mvarRetorno = 2
 					GoTo DesfazTransacao
 				End If
@@ -956,7 +955,7 @@ Partial Public Class CRCadastroDePessoal
 			If CRCPesLib.oSql.CR_Traduz(sSql, False) Then
 				mvarCn.Execute(CRCPesLib.oSql.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
 			Else
-				Z = CRCPesLib.oErro.CR_ExibeErros(1019, CRCPesLib.oSql.CR_MsgErro & vbCrLf & CRCPesLib.oSql.CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosFuncionais)", 1)
+				CRCPesLib.oErro.CR_ExibeErros(1019, CRCPesLib.oSql.CR_MsgErro & vbCrLf & CRCPesLib.oSql.CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosFuncionais)", 1)
 				MsgBox6(CRCPesLib.oSql.CR_SQLGerado, MsgBoxStyle.Critical, "SqlGerado")
 				MsgBox6(sSql, MsgBoxStyle.Critical, "SqlEntrada")
 				mvarRetorno = 2
@@ -1012,7 +1011,7 @@ Partial Public Class CRCadastroDePessoal
 		If CRCPesLib.oSql.CR_Traduz(sSql, False) Then
 			mvarCn.Execute(CRCPesLib.oSql.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
 		Else
-			Z = CRCPesLib.oErro.CR_ExibeErros(1019, CRCPesLib.oSql.CR_MsgErro & vbCrLf & CRCPesLib.oSql.CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosFuncionais)", 1)
+			CRCPesLib.oErro.CR_ExibeErros(1019, CRCPesLib.oSql.CR_MsgErro & vbCrLf & CRCPesLib.oSql.CR_SQLGerado, vbCritical, "CRCadPes (EditaDadosFuncionais)", 1)
 			MsgBox6(CRCPesLib.oSql.CR_SQLGerado, MsgBoxStyle.Critical, "SqlGerado")
 			MsgBox6(sSql, MsgBoxStyle.Critical, "SqlEntrada")
 			mvarRetorno = 2
@@ -1039,7 +1038,7 @@ ReleaseObjects:
 		Exit Sub
 		
 LocalError: 
-		Z = CRCPesLib.oErro.CR_ExibeErros(VB.Err.Number, VB.Err.Description, vbCritical, "CRCadPes (EditaDadosFuncionais)", 0)
+		CRCPesLib.oErro.CR_ExibeErros(VB.Err.Number, VB.Err.Description, vbCritical, "CRCadPes (EditaDadosFuncionais)", 0)
 		mvarRetorno = 2
 		If mEstaNaTransacao Then
 			mvarCn.RollbackTrans()

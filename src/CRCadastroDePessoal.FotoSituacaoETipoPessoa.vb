@@ -8,7 +8,6 @@ Partial Public Class CRCadastroDePessoal
     Public Function CR_BuscaFoto() As String
 
         On Error GoTo TrataErro
-        Dim lRetorno As Short
         Dim rdTmp As ADODB.Recordset
         Dim Cmd As String = ""
         Dim byChunk() As Byte
@@ -18,13 +17,13 @@ Partial Public Class CRCadastroDePessoal
         CR_BuscaFoto = ""
 
         If Not mvarInicializado Then
-            lRetorno = oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (BuscaFoto)", 1)
+            oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (BuscaFoto)", 1)
 
         ElseIf mvarCodPessoa < 1 Then
-            lRetorno = oErro.CR_ExibeErros(1034, "", vbCritical, "CRCadPes (BuscaFoto)", 1)
+            oErro.CR_ExibeErros(1034, "", vbCritical, "CRCadPes (BuscaFoto)", 1)
 
         ElseIf Trim(mvarTmpPath) = "" Then
-            lRetorno = oErro.CR_ExibeErros(1035, "", vbCritical, "CRCadPes (BuscaFoto)", 1)
+            oErro.CR_ExibeErros(1035, "", vbCritical, "CRCadPes (BuscaFoto)", 1)
         Else
             If Right(mvarTmpPath, 1) <> "\" Then
                 mvarTmpPath = mvarTmpPath & "\"
@@ -36,7 +35,7 @@ Partial Public Class CRCadastroDePessoal
                 If .CR_Traduz(Cmd, False) Then
                     rdTmp = mvarCn.Execute(.CR_SQLGerado, , 1)
                 Else
-                    lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (BuscaFoto)", 1)
+                    oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (BuscaFoto)", 1)
                     Exit Function
                 End If
             End With
@@ -74,7 +73,7 @@ ExitProc:
 
 TrataErro:
 
-        lRetorno = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (BuscaFoto)", 0)
+        oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (BuscaFoto)", 0)
         CR_BuscaFoto = ""
         Resume ExitProc
 
@@ -84,17 +83,16 @@ TrataErro:
 
         On Error GoTo TrataErro
 
-        Dim lRetorno As Short
         Dim Cmd As String
 
         Cmd = ""
 
         If Not mvarInicializado Then
-            lRetorno = oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (AtualizaSituacao)", 1)
+            oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (AtualizaSituacao)", 1)
             mvarRetorno = 2
             Exit Sub
         ElseIf mvarCodEmpresa = "" Then
-            lRetorno = oErro.CR_ExibeErros(557, "", vbCritical, "CRCadPes (AtualizaSituacao)", 1)
+            oErro.CR_ExibeErros(557, "", vbCritical, "CRCadPes (AtualizaSituacao)", 1)
             mvarRetorno = 2
             Exit Sub
         End If
@@ -119,7 +117,7 @@ TrataErro:
             If .CR_Traduz(Cmd, False) Then
                 mvarCn.Execute(.CR_SQLGerado)
             Else
-                lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AtualizaSituacao)", 1)
+                oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AtualizaSituacao)", 1)
                 mvarCn.RollbackTrans()
                 mvarRetorno = 2
                 Exit Sub
@@ -134,7 +132,7 @@ TrataErro:
                 If .CR_Traduz(Cmd, False) Then
                     mvarCn.Execute(.CR_SQLGerado)
                 Else
-                    lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AtualizaSituacao)", 1)
+                    oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AtualizaSituacao)", 1)
                     mvarCn.RollbackTrans()
                     mvarRetorno = 2
                     Exit Sub
@@ -150,7 +148,7 @@ TrataErro:
                 If .CR_Traduz(Cmd, False) Then
                     mvarDset = mvarCn.Execute(.CR_SQLGerado, , 0)
                 Else
-                    lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AtualizaSituacao)", 1)
+                    oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AtualizaSituacao)", 1)
                     mvarCn.RollbackTrans()
                     mvarRetorno = 2
                     Exit Sub
@@ -165,7 +163,7 @@ TrataErro:
                     If .CR_Traduz(Cmd, False) Then
                         mvarCn.Execute(.CR_SQLGerado)
                     Else
-                        lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AtualizaSituacao)", 1)
+                        oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AtualizaSituacao)", 1)
                         mvarCn.RollbackTrans()
                         mvarRetorno = 2
                         Exit Sub
@@ -183,7 +181,7 @@ ExitProc:
 
 TrataErro:
 
-        lRetorno = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (AtualizaSituacao)", 0)
+        oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (AtualizaSituacao)", 0)
         mvarCn.RollbackTrans()
         mvarRetorno = 2
         Resume ExitProc
@@ -194,20 +192,19 @@ TrataErro:
 		
 		On Error GoTo TrataErro
 		
-		Dim lRetorno As Short
 		Dim Cmd As String
 		
 		Cmd = ""
 		
 		If Not mvarInicializado Then
 			
-			lRetorno = oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (AlteraTipoPessoa)", 1)
+			oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (AlteraTipoPessoa)", 1)
 			mvarRetorno = 2
 			Exit Sub
 			
 		ElseIf mvarCodEmpresa = "" Then 
 			
-			lRetorno = oErro.CR_ExibeErros(557, "", vbCritical, "CRCadPes (AlteraTipoPessoa)", 1)
+			oErro.CR_ExibeErros(557, "", vbCritical, "CRCadPes (AlteraTipoPessoa)", 1)
 			mvarRetorno = 2
 			Exit Sub
 			
@@ -221,7 +218,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AlteraTipoPessoa)", 1)
+				oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AlteraTipoPessoa)", 1)
 				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
@@ -251,7 +248,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AlteraTipoPessoa)", 1)
+				oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AlteraTipoPessoa)", 1)
 				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
@@ -266,7 +263,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AlteraTipoPessoa)", 1)
+				oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (AlteraTipoPessoa)", 1)
 				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
@@ -282,7 +279,7 @@ ExitProc:
 		
 TrataErro: 
 		
-		lRetorno = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (AlteraTipoPessoa)", 1)
+		oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (AlteraTipoPessoa)", 1)
 		mvarCn.RollbackTrans()
 		mvarRetorno = 2
 		Resume ExitProc
@@ -293,20 +290,19 @@ TrataErro:
 		
 		On Error GoTo TrataErro
 		
-		Dim lRetorno As Short
 		Dim Cmd As String
 		
 		Cmd = ""
 		
 		If Not mvarInicializado Then
 			
-			lRetorno = oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (BuscaPessoa)", 1)
+			oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (BuscaPessoa)", 1)
 			mvarRetorno = 2
 			Exit Sub
 			
 		ElseIf mvarCodPessoa < 1 Then 
 			
-			lRetorno = oErro.CR_ExibeErros(1034, "", vbCritical, "CRCadPes (BuscaPessoa)", 1)
+			oErro.CR_ExibeErros(1034, "", vbCritical, "CRCadPes (BuscaPessoa)", 1)
 			mvarRetorno = 2
 			Exit Sub
 			
@@ -323,7 +319,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarDset = mvarCn.Execute(.CR_SQLGerado, , 0)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (BuscaPessoa)", 1)
+				oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (BuscaPessoa)", 1)
 				mvarRetorno = 2
 				Exit Sub
 			End If
@@ -345,7 +341,7 @@ ExitProc:
 		
 TrataErro: 
 		
-		lRetorno = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (BuscaPessoa)", 0)
+		oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (BuscaPessoa)", 0)
 		mvarRetorno = 2
 		
 	End Sub
@@ -354,21 +350,20 @@ TrataErro:
 		
 		On Error GoTo TrataErro
 		
-		Dim lRetorno As Short
 		Dim Cmd As String
 		
 		Cmd = ""
 		
 		If Not mvarInicializado Then
-			lRetorno = oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (RemoveMatricula)", 1)
+			oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (RemoveMatricula)", 1)
 			mvarRetorno = 2
 			Exit Sub
 		ElseIf pNovaMatricula < 1 Then 
-			lRetorno = oErro.CR_ExibeErros(313, "", vbCritical, "CRCadPes (RemoveMatricula)", 1)
+			oErro.CR_ExibeErros(313, "", vbCritical, "CRCadPes (RemoveMatricula)", 1)
 			mvarRetorno = 2
 			Exit Sub
 		ElseIf pCodPessoa < 1 Then 
-			lRetorno = oErro.CR_ExibeErros(1034, "", vbCritical, "CRCadPes (RemoveMatricula)", 1)
+			oErro.CR_ExibeErros(1034, "", vbCritical, "CRCadPes (RemoveMatricula)", 1)
 			mvarRetorno = 2
 			Exit Sub
 		End If
@@ -391,7 +386,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
+				oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
 				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
@@ -403,7 +398,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
+				oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
 				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
@@ -419,7 +414,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
+				oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
 				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
@@ -431,7 +426,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
+				oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
 				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
@@ -444,7 +439,7 @@ TrataErro:
 				If .CR_Traduz(Cmd, False) Then
 					mvarCn.Execute(.CR_SQLGerado)
 				Else
-					lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
+					oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
 					mvarCn.RollbackTrans()
 					mvarRetorno = 2
 					Exit Sub
@@ -457,7 +452,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
+				oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
 				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
@@ -469,7 +464,7 @@ TrataErro:
 			If .CR_Traduz(Cmd, False) Then
 				mvarCn.Execute(.CR_SQLGerado)
 			Else
-				lRetorno = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
+				oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "CRCadPes (RemoveMatricula)", 1)
 				mvarCn.RollbackTrans()
 				mvarRetorno = 2
 				Exit Sub
@@ -483,7 +478,7 @@ TrataErro:
 		
 TrataErro: 
 		
-		lRetorno = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (RemoveMatricula)", 0)
+		oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (RemoveMatricula)", 0)
 		Resume ExitProc
 		
 ExitProc: 

@@ -585,9 +585,8 @@ Partial Public Class CRCadastroDePessoal
 ' The error number and description go to CR_ExibeErros with this method's name as the source.
 ' mvarRetorno is then set to 2, so callers can tell a failed copy from a missing row.
 CR_ErroLabel: 
-		Dim vbRetorno As Short
 		
-		vbRetorno = CRCPesLib.oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (MoveDadosPFI)", 0)
+		CRCPesLib.oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (MoveDadosPFI)", 0)
 		mvarRetorno = 2
 		Exit Sub
 		Resume

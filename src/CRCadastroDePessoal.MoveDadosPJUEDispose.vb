@@ -134,8 +134,7 @@ Partial Public Class CRCadastroDePessoal
 ' Fields assigned before the failing column keep their new values. The rest keep what they held
 ' before.
 Trata_Erro: 
-		Dim ret As Short
-		ret = CRCPesLib.oErro.CR_ExibeErros(Err.Number, Err.Description, CRErro80.enumTipoErro.cr_fatalReturn, "CRCadPes (MoveDadosPJU)", 0)
+		CRCPesLib.oErro.CR_ExibeErros(Err.Number, Err.Description, CRErro80.enumTipoErro.cr_fatalReturn, "CRCadPes (MoveDadosPJU)", 0)
 		mvarRetorno = 2
 		
 	End Sub
@@ -215,7 +214,6 @@ Trata_Erro:
 		
 Trata_Sai: 
 		
-		CR_f77ExisteColunaTabela = CR_f77ExisteColunaTabela
 		' RS is still Nothing when Execute failed or never ran.
 		If Not RS Is Nothing Then
 			RS.Close()

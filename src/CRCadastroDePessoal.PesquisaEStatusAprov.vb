@@ -18,7 +18,6 @@ Partial Public Class CRCadastroDePessoal
 		' ********************************************************************************
 		Dim vSQL As String
 		Dim lResult As ADODB.Recordset
-		Dim ErrorReturn As Short
 		
 		On Error GoTo Trata_Erro
 		
@@ -28,7 +27,7 @@ Partial Public Class CRCadastroDePessoal
 		'Monta query
 		If Not pAutomatica Then 
 			If mvarMatrExterna < 1 Then 
-				ErrorReturn = oErro.CR_ExibeErros(466, "", vbCritical, "CRCadPes (PesquisaMatricula)", 1)
+				oErro.CR_ExibeErros(466, "", vbCritical, "CRCadPes (PesquisaMatricula)", 1)
 				GoTo Fim
 			End If
 			If mvarCodEspAgrupMatr = "" Then
@@ -67,7 +66,7 @@ Partial Public Class CRCadastroDePessoal
 				If .CR_Traduz(vSQL, False) Then 
 					lResult = mvarCn.Execute(.CR_SQLGerado, , 0)
 				Else
-					ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (PesquisaMatricula)", 1)
+					oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (PesquisaMatricula)", 1)
 					GoTo Fim
 				End If
 			End With
@@ -112,7 +111,7 @@ Partial Public Class CRCadastroDePessoal
 				If .CR_Traduz(vSQL, False) Then 
 					lResult = mvarCn.Execute(.CR_SQLGerado, , 0)
 				Else
-					ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (PesquisaMatricula)", 1)
+					oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (PesquisaMatricula)", 1)
 					GoTo Fim
 				End If
 			End With
@@ -135,7 +134,7 @@ Fim:
 		Exit Function
 		
 Trata_Erro: 
-		ErrorReturn = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (PesquisaMatricula)", 0)
+		oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (PesquisaMatricula)", 0)
 		Resume Fim
 	End Function
 	
@@ -149,19 +148,18 @@ Trata_Erro:
 			On Error GoTo Trata_Erro
 			
 			Dim vSQL As String
-			Dim ErrorReturn As Short
 			vSQL = ""
 			
 			On Error GoTo Trata_Erro
 			
 			If Not mvarInicializado Then 
-				ErrorReturn = oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (StatusAprov)", 1)
+				oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (StatusAprov)", 1)
 				mvarRetorno = 2
 				Exit Sub
 			End If
 			
 			If mvarCodEmpresa = "" Then 
-				ErrorReturn = oErro.CR_ExibeErros(557, "", vbCritical, "CRCadPes (StatusAprov)", 1)
+				oErro.CR_ExibeErros(557, "", vbCritical, "CRCadPes (StatusAprov)", 1)
 				mvarRetorno = 2
 				Exit Sub
 			End If
@@ -176,7 +174,7 @@ Trata_Erro:
 				If .CR_Traduz(vSQL, False) Then 
 					mvarCn.Execute(.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
 				Else
-					ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (StatusAprov)", 1)
+					oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (StatusAprov)", 1)
 					mvarCn.RollbackTrans()
 					mvarRetorno = 2
 					Exit Sub
@@ -206,7 +204,7 @@ Trata_Erro:
 				If .CR_Traduz(vSQL, False) Then 
 					mvarCn.Execute(.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
 				Else
-					ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (StatusAprov)", 1)
+					oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (StatusAprov)", 1)
 					mvarCn.RollbackTrans()
 					mvarRetorno = 2
 					Exit Sub
@@ -226,7 +224,7 @@ Trata_Erro:
 	            If .CR_Traduz(vSQL, False) Then
 	                mvarCn.Execute(.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
 	            Else
-	                ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (StatusAprov)", 1)
+	                oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (StatusAprov)", 1)
 	                mvarCn.RollbackTrans()
 	                mvarRetorno = 2
 	                Exit Sub
@@ -243,7 +241,7 @@ Fim:
 			Exit Sub
 			
 Trata_Erro: 
-			ErrorReturn = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (StatusAprov)", 0)
+			oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (StatusAprov)", 0)
 			mvarCn.RollbackTrans()
 			mvarRetorno = 2
 			
@@ -265,7 +263,6 @@ Trata_Erro:
 			Dim nCont As Short
 			Dim vSQL As String
 			Dim vOperador As String
-			Dim ErrorReturn As Short
 			
 			On Error GoTo Trata_Erro
 			
@@ -274,7 +271,7 @@ Trata_Erro:
 			vSQL = ""
 			
 			If Not mvarInicializado Then 
-				ErrorReturn = oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (VerificaCadastro)", 1)
+				oErro.CR_ExibeErros(1005, "", vbCritical, "CRCadPes (VerificaCadastro)", 1)
 				GoTo Fim
 			End If
 			
@@ -301,7 +298,7 @@ Trata_Erro:
 				If .CR_Traduz(vSQL, False) Then 
 					rs = mvarCn.Execute(.CR_SQLGerado, , 0)
 				Else
-					ErrorReturn = oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (VerificaCadastro)", 1)
+					oErro.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "CRCadPes (VerificaCadastro)", 1)
 					GoTo Fim
 				End If
 			End With
@@ -332,7 +329,7 @@ Fim:
 			Exit Function
 			
 Trata_Erro: 
-			ErrorReturn = oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (VerificaCadastro)", 0)
+			oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "CRCadPes (VerificaCadastro)", 0)
 			CR_VerificaCadastro = -1
 			
 			Resume Fim

@@ -525,19 +525,18 @@ Partial Public Class CRCadastroDePessoal
 
         Dim vSQL As String = ""
         Dim rsAcesso As ADODB.Recordset
-        Dim A As Short
 
         ' No database access is attempted until the object is initialized. mvarCn is used directly
         ' below without further checks.
         If Not mvarInicializado Then
-            A = CRCPesLib.oErro.CR_ExibeErros(1005, "", vbCritical, ObjectID & " (AtualizaAcesso)", 1)
+            CRCPesLib.oErro.CR_ExibeErros(1005, "", vbCritical, ObjectID & " (AtualizaAcesso)", 1)
             mvarRetorno = 2 : Exit Sub
         End If
 		
         ' CodPessoa is the key of both tables written here. Zero or a negative value is rejected
         ' before any query runs.
         If mvarCodPessoa < 1 Then
-            A = CRCPesLib.oErro.CR_ExibeErros(1034, "", vbCritical, ObjectID & " (AtualizaAcesso)", 1)
+            CRCPesLib.oErro.CR_ExibeErros(1034, "", vbCritical, ObjectID & " (AtualizaAcesso)", 1)
             mvarRetorno = 2 : Exit Sub
         End If
 
@@ -550,7 +549,7 @@ Partial Public Class CRCadastroDePessoal
             If .CR_Traduz(vSQL, False) Then
                 rsAcesso = mvarCn.Execute(.CR_SQLGerado, , 0)
             Else
-                A = CRCPesLib.oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, ObjectID & " (AtualizaAcesso)", 1)
+                CRCPesLib.oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, ObjectID & " (AtualizaAcesso)", 1)
                 ' A failed translation here skips all the writes below, because nothing has been
                 ' changed yet.
                 mvarRetorno = 2 : GoTo CR_FINAL
@@ -591,7 +590,7 @@ Partial Public Class CRCadastroDePessoal
             If .CR_Traduz(vSQL, False) Then
                 mvarCn.Execute(.CR_SQLGerado)
             Else
-                A = CRCPesLib.oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, ObjectID & " (AtualizaAcesso)", 1)
+                CRCPesLib.oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, ObjectID & " (AtualizaAcesso)", 1)
                 ' Reaching this point means the PESSOA_ACESSO statement could not be translated.
                 ' The history and the approver flags are then skipped as well.
                 mvarRetorno = 2 : GoTo CR_FINAL
@@ -615,7 +614,7 @@ Partial Public Class CRCadastroDePessoal
                 ' above is no longer needed once the INSERT or UPDATE has been chosen.
                 rsAcesso = mvarCn.Execute(.CR_SQLGerado, , 0)
             Else
-                A = CRCPesLib.oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, ObjectID & " (AtualizaAcesso)", 1)
+                CRCPesLib.oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, ObjectID & " (AtualizaAcesso)", 1)
                 mvarRetorno = 2 : GoTo CR_FINAL
             End If
         End With
@@ -641,7 +640,7 @@ Partial Public Class CRCadastroDePessoal
             If .CR_Traduz(vSQL, False) Then
                 mvarCn.Execute(.CR_SQLGerado)
             Else
-                A = CRCPesLib.oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, ObjectID & " (AtualizaAcesso)", 1)
+                CRCPesLib.oErro.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, ObjectID & " (AtualizaAcesso)", 1)
                 ' The access row and any password history written above stay in place when this
                 ' last step fails.
                 mvarRetorno = 2 : GoTo CR_FINAL
@@ -657,9 +656,8 @@ CR_FINAL:
 ' Resume CR_FINAL clears the error state before cleanup, so the caller gets no exception. Failure
 ' is signalled only through mvarRetorno = 2.
 CR_ERRO:
-        ' The reported source has the form "CRCadPes (AtualizaAcesso)". The result of
-        ' CR_ExibeErros is stored in A and not used.
-        A = CRCPesLib.oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, ObjectID & " (AtualizaAcesso)", 0)
+        ' The reported source has the form "CRCadPes (AtualizaAcesso)".
+        CRCPesLib.oErro.CR_ExibeErros(Err.Number, Err.Description, vbCritical, ObjectID & " (AtualizaAcesso)", 0)
         mvarRetorno = 2
         Resume CR_FINAL
     End Sub
