@@ -339,15 +339,15 @@ Partial Public Class CRCadastroDePessoal
             If VB6VariantMethods.IsNull6(.Fields("pfuESIndMV").Value) Then
                 mpfuESIndMV = 0
             Else
-                ' CShort overflows on values beyond the Short range, which ends in the error
-                ' handler with 2.
-                mpfuESIndMV = CShort((.Fields("pfuESIndMV").Value))
+                ' A value beyond the Short range overflows, which ends in the error handler
+                ' with 2.
+                mpfuESIndMV = .Fields("pfuESIndMV").Value
             End If
 
             If VB6VariantMethods.IsNull6(.Fields("pfuESIndSimples").Value) Then
                 mpfuESIndSimples = 0
             Else
-                mpfuESIndSimples = CShort((.Fields("pfuESIndSimples").Value))
+                mpfuESIndSimples = .Fields("pfuESIndSimples").Value
             End If
 
             If VB6VariantMethods.IsNull6(.Fields("pfuESCodCateg").Value) Then
@@ -359,13 +359,13 @@ Partial Public Class CRCadastroDePessoal
             If VB6VariantMethods.IsNull6(.Fields("pfuESGrauExp").Value) Then
                 mpfuESGrauExp = 0
             Else
-                mpfuESGrauExp = CShort((.Fields("pfuESGrauExp").Value))
+                mpfuESGrauExp = .Fields("pfuESGrauExp").Value
             End If
 
             If VB6VariantMethods.IsNull6(.Fields("pfuESTpContaBancaria").Value) Then
                 mpfuESTpContaBancaria = 0
             Else
-                mpfuESTpContaBancaria = CShort((.Fields("pfuESTpContaBancaria").Value))
+                mpfuESTpContaBancaria = .Fields("pfuESTpContaBancaria").Value
             End If
 
             If VB6VariantMethods.IsNull6(.Fields("pfuESCodMotCtrPrazo").Value) Then
@@ -491,7 +491,7 @@ LBL_Trata_Erro:
             wSql = wSql & " WHERE "
 
             ' mvarCodPessoa is an Integer validated above, so it is appended without quotes.
-            wSql = wSql & " PP.pesCodPessoa=%" & CStr(mvarCodPessoa)
+            wSql = wSql & " PP.pesCodPessoa=%" & mvarCodPessoa
 
             With oSql
                 ' The built text is not run directly. Only the translated CR_SQLGerado is

@@ -146,56 +146,56 @@ Trata_Erro:
         mpesLogin = "" & mvarDset.Fields("PESLogin").Value     '---07.07.10
         mpesTelCelularExtra = "" & mvarDset.Fields("PESTelCelularExtra").Value     '---22.02.10
 
-        ' CType of a Null value to String would raise an error, so Null is mapped to "" first.
+        ' Converting a Null value to String would raise an error, so Null is mapped to "" first.
         If IsNull6(mvarDset.Fields("pesESEndTpLogradouro").Value) Then
             mpesESEndTpLogradouro = ""
         Else
-            mpesESEndTpLogradouro = CType(mvarDset.Fields("pesESEndTpLogradouro").Value, String)
+            mpesESEndTpLogradouro = mvarDset.Fields("pesESEndTpLogradouro").Value
         End If
         If IsNull6(mvarDset.Fields("pesESEndCodMunicipio").Value) Then
             mpesESEndCodMunicipio = ""
         Else
-            mpesESEndCodMunicipio = CType(mvarDset.Fields("pesESEndCodMunicipio").Value, String)
+            mpesESEndCodMunicipio = mvarDset.Fields("pesESEndCodMunicipio").Value
         End If
         If IsNull6(mvarDset.Fields("pesESExtPaisResidencia").Value) Then
             mpesESExtPaisResidencia = ""
         Else
-            mpesESExtPaisResidencia = CType(mvarDset.Fields("pesESExtPaisResidencia").Value, String)
+            mpesESExtPaisResidencia = mvarDset.Fields("pesESExtPaisResidencia").Value
         End If
         If IsNull6(mvarDset.Fields("pesESExtTpLogradouro").Value) Then
             mpesESExtTpLogradouro = ""
         Else
-            mpesESExtTpLogradouro = CType(mvarDset.Fields("pesESExtTpLogradouro").Value, String)
+            mpesESExtTpLogradouro = mvarDset.Fields("pesESExtTpLogradouro").Value
         End If
         If IsNull6(mvarDset.Fields("pesESExtDescLogradouro").Value) Then
             mpesESExtDescLogradouro = ""
         Else
-            mpesESExtDescLogradouro = CType(mvarDset.Fields("pesESExtDescLogradouro").Value, String)
+            mpesESExtDescLogradouro = mvarDset.Fields("pesESExtDescLogradouro").Value
         End If
         If IsNull6(mvarDset.Fields("pesESExtNrLogradouro").Value) Then
             mpesESExtNrLogradouro = ""
         Else
-            mpesESExtNrLogradouro = CType(mvarDset.Fields("pesESExtNrLogradouro").Value, String)
+            mpesESExtNrLogradouro = mvarDset.Fields("pesESExtNrLogradouro").Value
         End If
         If IsNull6(mvarDset.Fields("pesESExtComplemento").Value) Then
             mpesESExtComplemento = ""
         Else
-            mpesESExtComplemento = CType(mvarDset.Fields("pesESExtComplemento").Value, String)
+            mpesESExtComplemento = mvarDset.Fields("pesESExtComplemento").Value
         End If
         If IsNull6(mvarDset.Fields("pesESExtBairro").Value) Then
             mpesESExtBairro = ""
         Else
-            mpesESExtBairro = CType(mvarDset.Fields("pesESExtBairro").Value, String)
+            mpesESExtBairro = mvarDset.Fields("pesESExtBairro").Value
         End If
         If IsNull6(mvarDset.Fields("pesESExtNomeCidade").Value) Then
             mpesESExtNomeCidade = ""
         Else
-            mpesESExtNomeCidade = CType(mvarDset.Fields("pesESExtNomeCidade").Value, String)
+            mpesESExtNomeCidade = mvarDset.Fields("pesESExtNomeCidade").Value
         End If
         If IsNull6(mvarDset.Fields("pesESExtCodPostal").Value) Then
             mpesESExtCodPostal = ""
         Else
-            mpesESExtCodPostal = CType(mvarDset.Fields("pesESExtCodPostal").Value, String)
+            mpesESExtCodPostal = mvarDset.Fields("pesESExtCodPostal").Value
         End If
         mpesESResidExterior = 0 & mvarDset.Fields("pesESResidExterior").Value
 
@@ -208,13 +208,13 @@ Trata_Erro:
         ' whenever it does.
         If CR_f77ExisteColunaTabela("PESSOA_PESS", "pesCEmergNome") Then
             If Not IsNull6(mvarDset.Fields("pesCEmergNome").Value) Then
-                mpesCEmergNome = CType(mvarDset.Fields("pesCEmergNome").Value, String)
+                mpesCEmergNome = mvarDset.Fields("pesCEmergNome").Value
             End If
             If Not IsNull6(mvarDset.Fields("pesCEmergGrauParent").Value) Then
-                mpesCEmergGrauParent = CType(mvarDset.Fields("pesCEmergGrauParent").Value, String)
+                mpesCEmergGrauParent = mvarDset.Fields("pesCEmergGrauParent").Value
             End If
             If Not IsNull6(mvarDset.Fields("pesCEmergTelefone").Value) Then
-                mpesCEmergTelefone = CType(mvarDset.Fields("pesCEmergTelefone").Value, String)
+                mpesCEmergTelefone = mvarDset.Fields("pesCEmergTelefone").Value
             End If
         End If
 

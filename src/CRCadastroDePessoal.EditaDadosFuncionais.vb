@@ -46,7 +46,7 @@ Partial Public Class CRCadastroDePessoal
 		'existe, se for o caso so um UPDATE, caso contrário, um INSERT
 		sSql = "SELECT * FROM PESSOA_FUNC"
 		sSql = sSql & " WHERE "
-		sSql = sSql & " pfuCodPessoa = %" & CStr(mvarCodPessoa)
+		sSql = sSql & " pfuCodPessoa = %" & mvarCodPessoa
 		' When translation fails, the message and the generated SQL are shown and mvarRetorno
 		' becomes 2. No transaction is open yet, so the method only releases objects.
 		If CRCPesLib.oSql.CR_Traduz(sSql, False) Then
@@ -68,7 +68,7 @@ Partial Public Class CRCadastroDePessoal
 		
 		sSql = "SELECT * FROM PESSOA_FIS_FUNC"
 		sSql = sSql & " WHERE "
-		sSql = sSql & " pffCodPessoa =%" & CStr(mvarCodPessoa)
+		sSql = sSql & " pffCodPessoa =%" & mvarCodPessoa
 		If CRCPesLib.oSql.CR_Traduz(sSql, False) Then
 			R1 = mvarCn.Execute(CRCPesLib.oSql.CR_SQLGerado, , 0)
 		Else
@@ -135,7 +135,7 @@ Partial Public Class CRCadastroDePessoal
 			' amounts follow #, and dates follow @. CR_Traduz reads the marked string and leaves
 			' the resulting statement in CR_SQLGerado, which is what gets executed.
 			sSql = sSql & "VALUES ("
-			sSql = sSql & " %" & CStr(mvarCodPessoa)
+			sSql = sSql & " %" & mvarCodPessoa
 			sSql = sSql & ",$[" & mpfuCodBancoPgto & "]"
 			sSql = sSql & ",$[" & mpfuNroDigCCorrente & "]"
 			sSql = sSql & ",$[" & mpfuTipoSalario & "]"
@@ -157,7 +157,7 @@ Partial Public Class CRCadastroDePessoal
 			Else
 				sSql = sSql & ",@" & mpfuDtTerminoContrato
 			End If
-			sSql = sSql & ",%" & CStr(mpfuCodGRPS)
+			sSql = sSql & ",%" & mpfuCodGRPS
 			sSql = sSql & ",$[" & mpfuCategTrab & "]"
 			sSql = sSql & ",$[" & mpfuClasseContrib & "]"
 			sSql = sSql & ",$[" & mpfuOcorrencia & "]"
@@ -165,10 +165,10 @@ Partial Public Class CRCadastroDePessoal
 			' pfuObservacao, and so on up to mpfuObservacao4 into pfuObservacao3. pfuReserva is
 			' always written as NULL.
 			sSql = sSql & ",$[" & mpfuObservacao1 & "],$[" & mpfuObservacao2 & "],$[" & mpfuObservacao3 & "],$[" & mpfuObservacao4 & "],NULL"
-			sSql = sSql & ",%" & CStr(mpfuIdRecMesAnt)
-			sSql = sSql & ",%" & CStr(mpfuIdRecMesAtu)
-			sSql = sSql & ",%" & CStr(mpfuIdRefDissidio)
-			sSql = sSql & ",%" & CStr(mpfuCodPessoaSuperv)
+			sSql = sSql & ",%" & mpfuIdRecMesAnt
+			sSql = sSql & ",%" & mpfuIdRecMesAtu
+			sSql = sSql & ",%" & mpfuIdRefDissidio
+			sSql = sSql & ",%" & mpfuCodPessoaSuperv
 			If mTipoRateioProjeto = 0 Then
 				If Not IsDate6(mpfuDtTermProrrogContr) Then
 					sSql = sSql & ",NULL"
@@ -200,19 +200,19 @@ Partial Public Class CRCadastroDePessoal
 				
 				
 			End If
-			sSql = sSql & ",%" & CStr(mpfuRequisVaga)
-			sSql = sSql & ",%" & CStr(mpfuDireitoBaixada)
-			sSql = sSql & ",%" & CStr(mpfuAlojar)
+			sSql = sSql & ",%" & mpfuRequisVaga
+			sSql = sSql & ",%" & mpfuDireitoBaixada
+			sSql = sSql & ",%" & mpfuAlojar
 			sSql = sSql & ",$[" & mpfuTipoAlojamento & "]"
 			sSql = sSql & ",$[" & mpfuCodAlojamento & "]"
 			sSql = sSql & ",$[" & mpfuCodSubContratado & "]"
-			sSql = sSql & ",%" & CStr(mpfuTipoCCorrente)
+			sSql = sSql & ",%" & mpfuTipoCCorrente
 			
-			sSql = sSql & ",%" & CStr(mpfuESIndMV)
-			sSql = sSql & ",%" & CStr(mpfuESIndSimples)
+			sSql = sSql & ",%" & mpfuESIndMV
+			sSql = sSql & ",%" & mpfuESIndSimples
 			sSql = sSql & ",$[" & mpfuESCodCateg & "]"
-			sSql = sSql & ",%" & CStr(mpfuESGrauExp)
-			sSql = sSql & ",%" & CStr(mpfuESTpContaBancaria)
+			sSql = sSql & ",%" & mpfuESGrauExp
+			sSql = sSql & ",%" & mpfuESTpContaBancaria
 			
 			sSql = sSql & ",$[" & mpfuESCodMotCtrPrazo & "]"
 			sSql = sSql & ",$[" & mpfuESDesMotCtrPrazo & "])"
@@ -238,7 +238,7 @@ Partial Public Class CRCadastroDePessoal
 			Else
 				sSql = sSql & ",pfuDtTerminoContrato =@" & mpfuDtTerminoContrato
 			End If
-			sSql = sSql & ",pfuCodGRPS =%" & CStr(mpfuCodGRPS)
+			sSql = sSql & ",pfuCodGRPS =%" & mpfuCodGRPS
 			sSql = sSql & ",pfuCategTrab =$[" & mpfuCategTrab & "]"
 			sSql = sSql & ",pfuClasseContrib =$[" & mpfuClasseContrib & "]"
 			sSql = sSql & ",pfuOcorrencia =$[" & mpfuOcorrencia & "]"
@@ -249,10 +249,10 @@ Partial Public Class CRCadastroDePessoal
 			sSql = sSql & ",pfuObservacao2 =$[" & mpfuObservacao3 & "]"
 			sSql = sSql & ",pfuObservacao3 =$[" & mpfuObservacao4 & "]"
 			sSql = sSql & ",pfuReserva =NULL"
-			sSql = sSql & ",pfuIdRecMesAnt =%" & CStr(mpfuIdRecMesAnt)
-			sSql = sSql & ",pfuIdRecMesAtu =%" & CStr(mpfuIdRecMesAtu)
-			sSql = sSql & ",pfuIdRefDissidio =%" & CStr(mpfuIdRefDissidio)
-			sSql = sSql & ",pfuCodPessoaSuperv =%" & CStr(mpfuCodPessoaSuperv)
+			sSql = sSql & ",pfuIdRecMesAnt =%" & mpfuIdRecMesAnt
+			sSql = sSql & ",pfuIdRecMesAtu =%" & mpfuIdRecMesAtu
+			sSql = sSql & ",pfuIdRefDissidio =%" & mpfuIdRefDissidio
+			sSql = sSql & ",pfuCodPessoaSuperv =%" & mpfuCodPessoaSuperv
 			
 			If Not IsDate6(mpfuDtTermProrrogContr) Then
 				sSql = sSql & ",pfuDtTermProrrogContr = NULL"
@@ -274,25 +274,25 @@ Partial Public Class CRCadastroDePessoal
 				sSql = sSql & ",pfuIDFuncionarioData =@" & mpfuIDFuncionarioData
 			End If
 			
-			sSql = sSql & ",pfuRequisVaga =%" & CStr(mpfuRequisVaga)
-			sSql = sSql & ",pfuDireitoBaixada =%" & CStr(mpfuDireitoBaixada)
-			sSql = sSql & ",pfuAlojar =%" & CStr(mpfuAlojar)
+			sSql = sSql & ",pfuRequisVaga =%" & mpfuRequisVaga
+			sSql = sSql & ",pfuDireitoBaixada =%" & mpfuDireitoBaixada
+			sSql = sSql & ",pfuAlojar =%" & mpfuAlojar
 			sSql = sSql & ",pfuTipoAlojamento =$[" & mpfuTipoAlojamento & "]"
 			sSql = sSql & ",pfuCodAlojamento =$[" & mpfuCodAlojamento & "]"
 			sSql = sSql & ",pfuCodSubContratado =$[" & mpfuCodSubContratado & "]"
-			sSql = sSql & ",pfuTipoCCorrente =%" & CStr(mpfuTipoCCorrente)
+			sSql = sSql & ",pfuTipoCCorrente =%" & mpfuTipoCCorrente
 			
-			sSql = sSql & ",pfuESIndMV =%" & CStr(mpfuESIndMV)
-			sSql = sSql & ",pfuESIndSimples =%" & CStr(mpfuESIndSimples)
+			sSql = sSql & ",pfuESIndMV =%" & mpfuESIndMV
+			sSql = sSql & ",pfuESIndSimples =%" & mpfuESIndSimples
 			sSql = sSql & ",pfuESCodCateg =$[" & mpfuESCodCateg & "]"
-			sSql = sSql & ",pfuESGrauExp =%" & CStr(mpfuESGrauExp)
-			sSql = sSql & ",pfuESTpContaBancaria =%" & CStr(mpfuESTpContaBancaria)
+			sSql = sSql & ",pfuESGrauExp =%" & mpfuESGrauExp
+			sSql = sSql & ",pfuESTpContaBancaria =%" & mpfuESTpContaBancaria
 			
 			sSql = sSql & ",pfuESCodMotCtrPrazo =$[" & mpfuESCodMotCtrPrazo & "]"
 			sSql = sSql & ",pfuESDesMotCtrPrazo =$[" & mpfuESDesMotCtrPrazo & "]"
 			
 			sSql = sSql & " WHERE "
-			sSql = sSql & " pfuCodPessoa =%" & CStr(mvarCodPessoa)
+			sSql = sSql & " pfuCodPessoa =%" & mvarCodPessoa
 		End If
 		
 		' On translation failure, both the generated SQL and the input SQL are shown in message
@@ -470,23 +470,23 @@ Partial Public Class CRCadastroDePessoal
 			sSql = sSql & ")"
 			
 			sSql = sSql & "VALUES ("
-			sSql = sSql & " %" & CStr(mvarCodPessoa)
+			sSql = sSql & " %" & mvarCodPessoa
 			sSql = sSql & ",$[" & mpffCodSindicato & "]"
 			sSql = sSql & ",$[" & mpffCodCargo & "]"
 			' pffDtVigTabSal is always written as NULL, both here and in the UPDATE.
 			sSql = sSql & ",$[" & mpffCodTabSalarial & "],NULL"
-			sSql = sSql & ",%" & CStr(mpffNivelSalarial)
+			sSql = sSql & ",%" & mpffNivelSalarial
 			sSql = sSql & ",$[" & mpffCodClasse & "]"
-			' CStr formats the amount with the current culture, so the text after # carries that
+			' The amount is formatted with the current culture, so the text after # carries that
 			' culture's decimal separator.
-			sSql = sSql & ",#" & CStr(mpffValorSalario)
+			sSql = sSql & ",#" & mpffValorSalario
 			' A new row gets 0 for pffVlrSalDissidio whatever mpffVlrSalDissidio holds. Only the
 			' UPDATE writes the member's value.
 			sSql = sSql & ",#0"
 			' The closing bracket of this $[ text is at the start of the next line, so keep the
 			' two lines together when editing.
 			sSql = sSql & ",$[" & mpffCodHorario
-			sSql = sSql & "],%" & CStr(mpffNroRegistro)
+			sSql = sSql & "],%" & mpffNroRegistro
 			sSql = sSql & ",$[" & mpffNroChapeira & "]"
 			If Not IsDate6(mpffPerAquisitivo) Then
 				sSql = sSql & ",NULL"
@@ -506,7 +506,7 @@ Partial Public Class CRCadastroDePessoal
 				sSql = sSql & ",@" & mpffDtRescisao
 			End If
 			
-			sSql = sSql & ",%" & CStr(mpffAvisoIndenizado)
+			sSql = sSql & ",%" & mpffAvisoIndenizado
 			If Not IsDate6(mpffDtAvisoPrevio) Then
 				sSql = sSql & ",NULL"
 			Else
@@ -515,21 +515,21 @@ Partial Public Class CRCadastroDePessoal
 			
 			sSql = sSql & ",$[" & mpffCausaResc & "]"
 			sSql = sSql & ",$[" & mpffCodMotivoSaida & "]"
-			sSql = sSql & ",%" & CStr(mpffMultiContrato)
-			sSql = sSql & ",%" & CStr(mpffNroMltContr)
-			sSql = sSql & ",%" & CStr(mpffIdDirigSindic)
+			sSql = sSql & ",%" & mpffMultiContrato
+			sSql = sSql & ",%" & mpffNroMltContr
+			sSql = sSql & ",%" & mpffIdDirigSindic
 			sSql = sSql & ",$[" & mpffCodCargoSindic & "]"
-			sSql = sSql & ",%" & CStr(mpffIdIntegrCipa)
+			sSql = sSql & ",%" & mpffIdIntegrCipa
 			sSql = sSql & ",$[" & mpffTipoBeneficiario & "]"
-			sSql = sSql & ",%" & CStr(mpffRAISComissao)
+			sSql = sSql & ",%" & mpffRAISComissao
 			sSql = sSql & ",$[" & mpffRAISTpVinculo & "]"
 			sSql = sSql & ",$[" & mpffRAISTpAdmissao & "]"
 			sSql = sSql & ",$[" & mpffRAISCausaResc & "]"
 			sSql = sSql & ",$[" & mpffRAISTpSalario & "]"
-			sSql = sSql & ",%" & CStr(mpffRAISMes13Sal)
-			sSql = sSql & ",%" & CStr(mpffRAISMesAdt13Sal)
-			sSql = sSql & ",%" & CStr(mpffRAISNroMeses)
-			sSql = sSql & ",%" & CStr(mpffRAISPartcipa)
+			sSql = sSql & ",%" & mpffRAISMes13Sal
+			sSql = sSql & ",%" & mpffRAISMesAdt13Sal
+			sSql = sSql & ",%" & mpffRAISNroMeses
+			sSql = sSql & ",%" & mpffRAISPartcipa
 			sSql = sSql & ",$[" & mpffFGTSTpAdmissao & "]"
 			sSql = sSql & ",$[" & mpffFGTSCausaResc & "]"
 			sSql = sSql & ",$[" & mpffFGTSCodBanco & "]"
@@ -548,23 +548,23 @@ Partial Public Class CRCadastroDePessoal
 			If mpffDiasVlTransp = 9999 Then
 				sSql = sSql & ",NULL"
 			Else
-				sSql = sSql & ",%" & CStr(mpffDiasVlTransp)
+				sSql = sSql & ",%" & mpffDiasVlTransp
 			End If
 			' pffReserva is always NULL.
 			sSql = sSql & ",NULL"
-			sSql = sSql & ",%" & CStr(mpffNroPontosBeneficio)
+			sSql = sSql & ",%" & mpffNroPontosBeneficio
 			sSql = sSql & ",$[" & mpffRacaCor & "]"
 			
-			sSql = sSql & ",%" & CStr(mpffESTpAdmissao)
-			sSql = sSql & ",%" & CStr(mpffESIndAdmissao)
-			sSql = sSql & ",%" & CStr(mpffESIndPrimeiroEmprego)
-			sSql = sSql & ",%" & CStr(mpffESTpRegimeTrab)
-			sSql = sSql & ",%" & CStr(mpffESTpRegimePrev)
-			sSql = sSql & ",%" & CStr(mpffESNatAtividade)
-			sSql = sSql & ",#" & CStr(mpffESVlrSalVariavel)
+			sSql = sSql & ",%" & mpffESTpAdmissao
+			sSql = sSql & ",%" & mpffESIndAdmissao
+			sSql = sSql & ",%" & mpffESIndPrimeiroEmprego
+			sSql = sSql & ",%" & mpffESTpRegimeTrab
+			sSql = sSql & ",%" & mpffESTpRegimePrev
+			sSql = sSql & ",%" & mpffESNatAtividade
+			sSql = sSql & ",#" & mpffESVlrSalVariavel
 			sSql = sSql & ",$[" & mpffESUnidSalVariavel & "]"
 			sSql = sSql & ",$[" & mpffESProcJud & "]"
-			sSql = sSql & ",%" & CStr(mpffESOptanteFGTS)
+			sSql = sSql & ",%" & mpffESOptanteFGTS
 			
 			
 			sSql = sSql & ",$[" & mpffESCNPJEmpregadorAnterior & "]"
@@ -585,7 +585,7 @@ Partial Public Class CRCadastroDePessoal
 			Else
 				sSql = sSql & ",@" & mpffESAdmissaoCedente
 			End If
-			sSql = sSql & ",%" & CStr(mpffESInfoOnusCedente)
+			sSql = sSql & ",%" & mpffESInfoOnusCedente
 			sSql = sSql & ",$[" & mpffESMSCategOrigem & "]"
 			sSql = sSql & ",$[" & mpffESMSCNPJOrigem & "]"
 			If Not IsDate6(mpffESMSDtAdmissaoOrigem) Then
@@ -595,11 +595,11 @@ Partial Public Class CRCadastroDePessoal
 			End If
 			sSql = sSql & ",$[" & mpffESMSMatricOrigem & "]"
 			
-			sSql = sSql & ",%" & CStr(mpffESESNatEstagio)
-			sSql = sSql & ",%" & CStr(mpffESESNivEstagio)
+			sSql = sSql & ",%" & mpffESESNatEstagio
+			sSql = sSql & ",%" & mpffESESNivEstagio
 			sSql = sSql & ",$[" & mpffESESAreaAtuacao & "]"
 			sSql = sSql & ",$[" & mpffESESNrApolice & "]"
-			sSql = sSql & ",#" & CStr(mpffESESVlrBolsa)
+			sSql = sSql & ",#" & mpffESESVlrBolsa
 			
 			If Not IsDate6(mpffESESDtPrevistaTermino) Then
 				sSql = sSql & ",NULL"
@@ -611,7 +611,7 @@ Partial Public Class CRCadastroDePessoal
 			sSql = sSql & ",$[" & mpffESESCodAgenteIntegracao & "]"
 			sSql = sSql & ",$[" & mpffESESCoordEstagioCPF & "]"
 			sSql = sSql & ",$[" & mpffESESCoordEstagioNome & "]"
-			sSql = sSql & ",%" & CStr(mpffESESCoordEstagioCodPessoa)
+			sSql = sSql & ",%" & mpffESESCoordEstagioCodPessoa
 			
 			If Not IsDate6(mpffESDtinicio) Then
 				sSql = sSql & ",NULL"
@@ -619,7 +619,7 @@ Partial Public Class CRCadastroDePessoal
 				sSql = sSql & ",@" & mpffESDtinicio
 			End If
 			
-			sSql = sSql & ",%" & CStr(mpffESReintTipo)
+			sSql = sSql & ",%" & mpffESReintTipo
 			sSql = sSql & ",$[" & mpffESReintNrProcesso & "]"
 			sSql = sSql & ",$[" & mpffESReintNrLeiAnistia & "]"
 			
@@ -635,23 +635,23 @@ Partial Public Class CRCadastroDePessoal
 				sSql = sSql & ",@" & mpffESReintDtEfeitoRetorno
 			End If
 			
-			sSql = sSql & ",%" & CStr(mpffESProcJudIRRF)
+			sSql = sSql & ",%" & mpffESProcJudIRRF
 			sSql = sSql & ",$[" & mpffESProcJudIRRFNro & "]"
-			sSql = sSql & ",%" & CStr(mpffESProcJudINSS)
+			sSql = sSql & ",%" & mpffESProcJudINSS
 			sSql = sSql & ",$[" & mpffESProcJudINSSNro & "]"
-			sSql = sSql & ",%" & CStr(mpffESTpRegimeJor)
-			sSql = sSql & ",%" & CStr(mpffESmotivoContratacao)
+			sSql = sSql & ",%" & mpffESTpRegimeJor
+			sSql = sSql & ",%" & mpffESmotivoContratacao
 			sSql = sSql & ",$[" & mpffEScpfSubstituido & "]"
 			sSql = sSql & ",$[" & mpffESmatricTrabSubstituido & "]"
 			sSql = sSql & ",$[" & mpffESdescSalVariavel & "]"
 			sSql = sSql & ",$[" & mpffESdescSalVariavel1 & "]"
 			sSql = sSql & ",$[" & mpffESdescSalVariavel2 & "]"
 			sSql = sSql & ",$[" & mpffESdescSalVariavel3 & "]"
-			sSql = sSql & ",%" & CStr(mpffEStrabAposentado)
+			sSql = sSql & ",%" & mpffEStrabAposentado
 			sSql = sSql & ",$[" & mpffESCodSindReprCateg & "]"
-			sSql = sSql & ",%" & CStr(mpffESReintPagtoJuizo)
-			sSql = sSql & ",%" & CStr(mpffESIndProvim)
-			sSql = sSql & ",%" & CStr(mpffESTpProvim)
+			sSql = sSql & ",%" & mpffESReintPagtoJuizo
+			sSql = sSql & ",%" & mpffESIndProvim
+			sSql = sSql & ",%" & mpffESTpProvim
 			If Not IsDate6(mpffESDtNomeacao) Then
 				sSql = sSql & ",NULL"
 			Else
@@ -672,12 +672,12 @@ Partial Public Class CRCadastroDePessoal
 			sSql = sSql & ",$[" & mpffESJustifContr2 & "]"
 			sSql = sSql & ",$[" & mpffESJustifContr3 & "]"
 			sSql = sSql & ",$[" & mpffESJustifContr4 & "]"
-			sSql = sSql & ",%" & CStr(mpffESTipoInclContrato)
-			sSql = sSql & ",%" & CStr(mpffESTpInscrEstabVinc)
+			sSql = sSql & ",%" & mpffESTipoInclContrato
+			sSql = sSql & ",%" & mpffESTpInscrEstabVinc
 			sSql = sSql & ",$[" & mpffESNrInscrEstabVinc & "]"
-			sSql = sSql & ",%" & CStr(mpffESTAprdTpInscr)
+			sSql = sSql & ",%" & mpffESTAprdTpInscr
 			sSql = sSql & ",$[" & mpffESTAprdNrInscr & "]"
-			sSql = sSql & ",%" & CStr(mpffESTTpPlanRP)
+			sSql = sSql & ",%" & mpffESTTpPlanRP
 			sSql = sSql & ",$[" & mpffESNrProcJudEstat & "]"
 			If Not IsDate6(mpffESDtIngrCarreira) Then
 				sSql = sSql & ",NULL"
@@ -689,33 +689,33 @@ Partial Public Class CRCadastroDePessoal
 			sSql = sSql & ",$[" & mpffESJustifProrrogContr3 & "]"
 			sSql = sSql & ",$[" & mpffESJustifProrrogContr4 & "]"
 			
-			sSql = sSql & ",%" & CStr(mpffESProcJudFGTS)
+			sSql = sSql & ",%" & mpffESProcJudFGTS
 			sSql = sSql & ",$[" & mpffESProcJudFGTSNro & "]"
-			sSql = sSql & ",%" & CStr(mpffESProcJudCSind)
+			sSql = sSql & ",%" & mpffESProcJudCSind
 			sSql = sSql & ",$[" & mpffESProcJudCSindNro & "]"
-			sSql = sSql & ",%" & CStr(mpffESProcJudSPIRRF)
+			sSql = sSql & ",%" & mpffESProcJudSPIRRF
 			sSql = sSql & ",$[" & mpffESProcJudSPIRRFNro & "]"
-			sSql = sSql & ",%" & CStr(mpffESProcJudSPRPPS)
+			sSql = sSql & ",%" & mpffESProcJudSPRPPS
 			sSql = sSql & ",$[" & mpffESProcJudSPRPPSNro & "]"
-			sSql = sSql & ",%" & CStr(mpffESProcJudBNIRRF)
+			sSql = sSql & ",%" & mpffESProcJudBNIRRF
 			sSql = sSql & ",$[" & mpffESProcJudBNIRRFNro & "]"
-			sSql = sSql & ",%" & CStr(mpffESProcJudBNRPPS)
+			sSql = sSql & ",%" & mpffESProcJudBNRPPS
 			sSql = sSql & ",$[" & mpffESProcJudBNRPPSNro & "]"
 			
-			sSql = sSql & ",%" & CStr(mpffESIdAbPerman)
+			sSql = sSql & ",%" & mpffESIdAbPerman
 			If Not IsDate6(mpffESDtAbPerman) Then
 				sSql = sSql & ",NULL"
 			Else
 				sSql = sSql & ",@" & mpffESDtAbPerman
 			End If
-			sSql = sSql & ",%" & CStr(mpffESIdCtrParcRem)
+			sSql = sSql & ",%" & mpffESIdCtrParcRem
 			If Not IsDate6(mpffESDtCtrParcRem) Then
 				sSql = sSql & ",NULL"
 			Else
 				sSql = sSql & ",@" & mpffESDtCtrParcRem
 			End If
-			sSql = sSql & ",%" & CStr(mpffESIdTetoRegGeral)
-			sSql = sSql & ",%" & CStr(mpffESIdRemCrgCedente)
+			sSql = sSql & ",%" & mpffESIdTetoRegGeral
+			sSql = sSql & ",%" & mpffESIdRemCrgCedente
 			
 			sSql = sSql & ",$[" & mpffEScpfAntMdCpf & "]"
 			sSql = sSql & ",$[" & mpffESmatricAntMdCpf & "]"
@@ -736,7 +736,7 @@ Partial Public Class CRCadastroDePessoal
 				' a row to change. It sits in the same transaction, so it is undone with them on
 				' failure.
 				sSql = "INSERT INTO PESSOA_FIS_FUNC(pffCodPessoa) VALUES "
-				sSql = sSql & "(%" & CStr(mvarCodPessoa) & ")"
+				sSql = sSql & "(%" & mvarCodPessoa & ")"
 				If CRCPesLib.oSql.CR_Traduz(sSql, False) Then
 					mvarCn.Execute(CRCPesLib.oSql.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
 				Else
@@ -753,12 +753,12 @@ Partial Public Class CRCadastroDePessoal
 			sSql = sSql & ",pffCodCargo =$[" & mpffCodCargo & "]"
 			sSql = sSql & ",pffCodTabSalarial=$[" & mpffCodTabSalarial & "]"
 			sSql = sSql & ",pffDtVigTabSal=NULL"
-			sSql = sSql & ",pffNivelSalarial =%" & CStr(mpffNivelSalarial)
+			sSql = sSql & ",pffNivelSalarial =%" & mpffNivelSalarial
 			sSql = sSql & ",pffCodClasse =$[" & mpffCodClasse & "]"
-			sSql = sSql & ",pffValorSalario =#" & CStr(mpffValorSalario)
-			sSql = sSql & ",pffVlrSalDissidio =#" & CStr(mpffVlrSalDissidio)
+			sSql = sSql & ",pffValorSalario =#" & mpffValorSalario
+			sSql = sSql & ",pffVlrSalDissidio =#" & mpffVlrSalDissidio
 			sSql = sSql & ",pffCodHorario =$[" & mpffCodHorario & "]"
-			sSql = sSql & ",pffNroRegistro =%" & CStr(mpffNroRegistro)
+			sSql = sSql & ",pffNroRegistro =%" & mpffNroRegistro
 			sSql = sSql & ",pffNroChapeira =$[" & mpffNroChapeira & "]"
 			If Not IsDate6(mpffPerAquisitivo) Then
 				sSql = sSql & ",pffPerAquisitivo = NULL"
@@ -776,7 +776,7 @@ Partial Public Class CRCadastroDePessoal
 				sSql = sSql & ",pffDtRescisao =@" & mpffDtRescisao
 			End If
 			
-			sSql = sSql & ",pffAvisoIndenizado =%" & CStr(mpffAvisoIndenizado)
+			sSql = sSql & ",pffAvisoIndenizado =%" & mpffAvisoIndenizado
 			If Not IsDate6(mpffDtAvisoPrevio) Then
 				sSql = sSql & ",pffDtAvisoPrevio = NULL"
 			Else
@@ -785,21 +785,21 @@ Partial Public Class CRCadastroDePessoal
 			
 			sSql = sSql & ",pffCausaResc =$[" & mpffCausaResc & "]"
 			sSql = sSql & ",pffCodMotivoSaida =$[" & mpffCodMotivoSaida & "]"
-			sSql = sSql & ",pffMultiContrato =%" & CStr(mpffMultiContrato)
-			sSql = sSql & ",pffNroMltContr =%" & CStr(mpffNroMltContr)
-			sSql = sSql & ",pffIdDirigSindic =%" & CStr(mpffIdDirigSindic)
+			sSql = sSql & ",pffMultiContrato =%" & mpffMultiContrato
+			sSql = sSql & ",pffNroMltContr =%" & mpffNroMltContr
+			sSql = sSql & ",pffIdDirigSindic =%" & mpffIdDirigSindic
 			sSql = sSql & ",pffCodCargoSindic =$[" & mpffCodCargoSindic & "]"
-			sSql = sSql & ",pffIdIntegrCipa =%" & CStr(mpffIdIntegrCipa)
+			sSql = sSql & ",pffIdIntegrCipa =%" & mpffIdIntegrCipa
 			sSql = sSql & ",pffTipoBeneficiario =$[" & mpffTipoBeneficiario & "]"
-			sSql = sSql & ",pffRAISComissao =%" & CStr(mpffRAISComissao)
+			sSql = sSql & ",pffRAISComissao =%" & mpffRAISComissao
 			sSql = sSql & ",pffRAISTpVinculo =$[" & mpffRAISTpVinculo & "]"
 			sSql = sSql & ",pffRAISTpAdmissao =$[" & mpffRAISTpAdmissao & "]"
 			sSql = sSql & ",pffRAISCausaResc =$[" & mpffRAISCausaResc & "]"
 			sSql = sSql & ",pffRAISTpSalario =$[" & mpffRAISTpSalario & "]"
-			sSql = sSql & ",pffRAISMes13Sal =%" & CStr(mpffRAISMes13Sal)
-			sSql = sSql & ",pffRAISMesAdt13Sal =%" & CStr(mpffRAISMesAdt13Sal)
-			sSql = sSql & ",pffRAISNroMeses =%" & CStr(mpffRAISNroMeses)
-			sSql = sSql & ",pffRAISPartcipa =%" & CStr(mpffRAISPartcipa)
+			sSql = sSql & ",pffRAISMes13Sal =%" & mpffRAISMes13Sal
+			sSql = sSql & ",pffRAISMesAdt13Sal =%" & mpffRAISMesAdt13Sal
+			sSql = sSql & ",pffRAISNroMeses =%" & mpffRAISNroMeses
+			sSql = sSql & ",pffRAISPartcipa =%" & mpffRAISPartcipa
 			sSql = sSql & ",pffFGTSTpAdmissao =$[" & mpffFGTSTpAdmissao & "]"
 			sSql = sSql & ",pffFGTSCausaResc =$[" & mpffFGTSCausaResc & "]"
 			sSql = sSql & ",pffFGTSCodBanco =$[" & mpffFGTSCodBanco & "]"
@@ -816,22 +816,22 @@ Partial Public Class CRCadastroDePessoal
 			If mpffDiasVlTransp = 9999 Then
 				sSql = sSql & ",pffDiasVlTransp =NULL"
 			Else
-				sSql = sSql & ",pffDiasVlTransp =%" & CStr(mpffDiasVlTransp)
+				sSql = sSql & ",pffDiasVlTransp =%" & mpffDiasVlTransp
 			End If
 			sSql = sSql & ",pffReserva =NULL"
-			sSql = sSql & ",pffNroPontosBeneficio =%" & CStr(mpffNroPontosBeneficio)
+			sSql = sSql & ",pffNroPontosBeneficio =%" & mpffNroPontosBeneficio
 			sSql = sSql & ",pffRacaCor =$[" & mpffRacaCor & "]"
 			
-			sSql = sSql & ",pffESTpAdmissao =%" & CStr(mpffESTpAdmissao)
-			sSql = sSql & ",pffESIndAdmissao =%" & CStr(mpffESIndAdmissao)
-			sSql = sSql & ",pffESIndPrimeiroEmprego =%" & CStr(mpffESIndPrimeiroEmprego)
-			sSql = sSql & ",pffESTpRegimeTrab =%" & CStr(mpffESTpRegimeTrab)
-			sSql = sSql & ",pffESTpRegimePrev =%" & CStr(mpffESTpRegimePrev)
-			sSql = sSql & ",pffESNatAtividade =%" & CStr(mpffESNatAtividade)
-			sSql = sSql & ",pffESVlrSalVariavel =#" & CStr(mpffESVlrSalVariavel)
+			sSql = sSql & ",pffESTpAdmissao =%" & mpffESTpAdmissao
+			sSql = sSql & ",pffESIndAdmissao =%" & mpffESIndAdmissao
+			sSql = sSql & ",pffESIndPrimeiroEmprego =%" & mpffESIndPrimeiroEmprego
+			sSql = sSql & ",pffESTpRegimeTrab =%" & mpffESTpRegimeTrab
+			sSql = sSql & ",pffESTpRegimePrev =%" & mpffESTpRegimePrev
+			sSql = sSql & ",pffESNatAtividade =%" & mpffESNatAtividade
+			sSql = sSql & ",pffESVlrSalVariavel =#" & mpffESVlrSalVariavel
 			sSql = sSql & ",pffESUnidSalVariavel =$[" & mpffESUnidSalVariavel & "]"
 			sSql = sSql & ",pffESProcJud =$[" & mpffESProcJud & "]"
-			sSql = sSql & ",pffESOptanteFGTS =%" & CStr(mpffESOptanteFGTS)
+			sSql = sSql & ",pffESOptanteFGTS =%" & mpffESOptanteFGTS
 			
 			sSql = sSql & ",pffESCNPJEmpregadorAnterior =$[" & mpffESCNPJEmpregadorAnterior & "]"
 			sSql = sSql & ",pffESMatriculaAnterior =$[" & mpffESMatriculaAnterior & "]"
@@ -850,7 +850,7 @@ Partial Public Class CRCadastroDePessoal
 			Else
 				sSql = sSql & ",pffESAdmissaoCedente  =@" & mpffESAdmissaoCedente
 			End If
-			sSql = sSql & ",pffESInfoOnusCedente =%" & CStr(mpffESInfoOnusCedente)
+			sSql = sSql & ",pffESInfoOnusCedente =%" & mpffESInfoOnusCedente
 			sSql = sSql & ",pffESMSCategOrigem =$[" & mpffESMSCategOrigem & "]"
 			sSql = sSql & ",pffESMSCNPJOrigem =$[" & mpffESMSCNPJOrigem & "]"
 			If Not IsDate6(mpffESMSDtAdmissaoOrigem) Then
@@ -860,11 +860,11 @@ Partial Public Class CRCadastroDePessoal
 			End If
 			sSql = sSql & ",pffESMSMatricOrigem =$[" & mpffESMSMatricOrigem & "]"
 			
-			sSql = sSql & ",pffESESNatEstagio =%" & CStr(mpffESESNatEstagio)
-			sSql = sSql & ",pffESESNivEstagio =%" & CStr(mpffESESNivEstagio)
+			sSql = sSql & ",pffESESNatEstagio =%" & mpffESESNatEstagio
+			sSql = sSql & ",pffESESNivEstagio =%" & mpffESESNivEstagio
 			sSql = sSql & ",pffESESAreaAtuacao =$[" & mpffESESAreaAtuacao & "]"
 			sSql = sSql & ",pffESESNrApolice =$[" & mpffESESNrApolice & "]"
-			sSql = sSql & ",pffESESVlrBolsa =#" & CStr(mpffESESVlrBolsa)
+			sSql = sSql & ",pffESESVlrBolsa =#" & mpffESESVlrBolsa
 			If Not IsDate6(mpffESESDtPrevistaTermino) Then
 				sSql = sSql & ",pffESESDtPrevistaTermino  = NULL"
 			Else
@@ -874,14 +874,14 @@ Partial Public Class CRCadastroDePessoal
 			sSql = sSql & ",pffESESCodAgenteIntegracao =$[" & mpffESESCodAgenteIntegracao & "]"
 			sSql = sSql & ",pffESESCoordEstagioCPF =$[" & mpffESESCoordEstagioCPF & "]"
 			sSql = sSql & ",pffESESCoordEstagioNome =$[" & mpffESESCoordEstagioNome & "]"
-			sSql = sSql & ",pffESESCoordEstagioCodPessoa =%" & CStr(mpffESESCoordEstagioCodPessoa)
+			sSql = sSql & ",pffESESCoordEstagioCodPessoa =%" & mpffESESCoordEstagioCodPessoa
 			
 			If Not IsDate6(mpffESDtinicio) Then
 				sSql = sSql & ",pffESDtinicio  = NULL"
 			Else
 				sSql = sSql & ",pffESDtinicio  =@" & mpffESDtinicio
 			End If
-			sSql = sSql & ",pffESReintTipo =%" & CStr(mpffESReintTipo)
+			sSql = sSql & ",pffESReintTipo =%" & mpffESReintTipo
 			sSql = sSql & ",pffESReintNrProcesso =$[" & mpffESReintNrProcesso & "]"
 			sSql = sSql & ",pffESReintNrLeiAnistia =$[" & mpffESReintNrLeiAnistia & "]"
 			If Not IsDate6(mpffESReintDtEfeito) Then
@@ -894,23 +894,23 @@ Partial Public Class CRCadastroDePessoal
 			Else
 				sSql = sSql & ",pffESReintDtEfeitoRetorno  =@" & mpffESReintDtEfeitoRetorno
 			End If
-			sSql = sSql & ",pffESProcJudIRRF =%" & CStr(mpffESProcJudIRRF)
+			sSql = sSql & ",pffESProcJudIRRF =%" & mpffESProcJudIRRF
 			sSql = sSql & ",pffESProcJudIRRFNro =$[" & mpffESProcJudIRRFNro & "]"
-			sSql = sSql & ",pffESProcJudINSS =%" & CStr(mpffESProcJudINSS)
+			sSql = sSql & ",pffESProcJudINSS =%" & mpffESProcJudINSS
 			sSql = sSql & ",pffESProcJudINSSNro =$[" & mpffESProcJudINSSNro & "]"
-			sSql = sSql & ",pffESTpRegimeJor =%" & CStr(mpffESTpRegimeJor)
-			sSql = sSql & ",pffESmotivoContratacao =%" & CStr(mpffESmotivoContratacao)
+			sSql = sSql & ",pffESTpRegimeJor =%" & mpffESTpRegimeJor
+			sSql = sSql & ",pffESmotivoContratacao =%" & mpffESmotivoContratacao
 			sSql = sSql & ",pffEScpfSubstituido =$[" & mpffEScpfSubstituido & "]"
 			sSql = sSql & ",pffESmatricTrabSubstituido =$[" & mpffESmatricTrabSubstituido & "]"
 			sSql = sSql & ",pffESdescSalVariavel =$[" & mpffESdescSalVariavel & "]"
 			sSql = sSql & ",pffESdescSalVariavel1 =$[" & mpffESdescSalVariavel1 & "]"
 			sSql = sSql & ",pffESdescSalVariavel2 =$[" & mpffESdescSalVariavel2 & "]"
 			sSql = sSql & ",pffESdescSalVariavel3 =$[" & mpffESdescSalVariavel3 & "]"
-			sSql = sSql & ",pffEStrabAposentado =%" & CStr(mpffEStrabAposentado)
+			sSql = sSql & ",pffEStrabAposentado =%" & mpffEStrabAposentado
 			sSql = sSql & ",pffESCodSindReprCateg =$[" & mpffESCodSindReprCateg & "]"
-			sSql = sSql & ",pffESReintPagtoJuizo =%" & CStr(mpffESReintPagtoJuizo)
-			sSql = sSql & ",pffESIndProvim =%" & CStr(mpffESIndProvim)
-			sSql = sSql & ",pffESTpProvim =%" & CStr(mpffESTpProvim)
+			sSql = sSql & ",pffESReintPagtoJuizo =%" & mpffESReintPagtoJuizo
+			sSql = sSql & ",pffESIndProvim =%" & mpffESIndProvim
+			sSql = sSql & ",pffESTpProvim =%" & mpffESTpProvim
 			If Not IsDate6(mpffESDtNomeacao) Then
 				sSql = sSql & ",pffESDtNomeacao  = NULL"
 			Else
@@ -931,13 +931,13 @@ Partial Public Class CRCadastroDePessoal
 			sSql = sSql & ",pffESJustifContr2 =$[" & mpffESJustifContr2 & "]"
 			sSql = sSql & ",pffESJustifContr3 =$[" & mpffESJustifContr3 & "]"
 			sSql = sSql & ",pffESJustifContr4 =$[" & mpffESJustifContr4 & "]"
-			sSql = sSql & ",pffESTipoInclContrato =%" & CStr(mpffESTipoInclContrato)
-			sSql = sSql & ",pffESTpInscrEstabVinc =%" & CStr(mpffESTpInscrEstabVinc)
+			sSql = sSql & ",pffESTipoInclContrato =%" & mpffESTipoInclContrato
+			sSql = sSql & ",pffESTpInscrEstabVinc =%" & mpffESTpInscrEstabVinc
 			sSql = sSql & ",pffESNrInscrEstabVinc =$[" & mpffESNrInscrEstabVinc & "]"
-			sSql = sSql & ",pffESTAprdTpInscr =%" & CStr(mpffESTAprdTpInscr)
+			sSql = sSql & ",pffESTAprdTpInscr =%" & mpffESTAprdTpInscr
 			sSql = sSql & ",pffESTAprdNrInscr =$[" & mpffESTAprdNrInscr & "]"
 			
-			sSql = sSql & ",pffESTTpPlanRP =%" & CStr(mpffESTTpPlanRP)
+			sSql = sSql & ",pffESTTpPlanRP =%" & mpffESTTpPlanRP
 			sSql = sSql & ",pffESNrProcJudEstat =$[" & mpffESNrProcJudEstat & "]"
 			If Not IsDate6(mpffESDtIngrCarreira) Then
 				sSql = sSql & ",pffESDtIngrCarreira  = NULL"
@@ -950,7 +950,7 @@ Partial Public Class CRCadastroDePessoal
 			sSql = sSql & ",pffESJustifProrrogContr4 =$[" & mpffESJustifProrrogContr4 & "]"
 			
 			sSql = sSql & " WHERE "
-			sSql = sSql & " pffCodPessoa =%" & CStr(mvarCodPessoa)
+			sSql = sSql & " pffCodPessoa =%" & mvarCodPessoa
 			
 			If CRCPesLib.oSql.CR_Traduz(sSql, False) Then
 				mvarCn.Execute(CRCPesLib.oSql.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
@@ -965,33 +965,33 @@ Partial Public Class CRCadastroDePessoal
 			' Second part of the PESSOA_FIS_FUNC update. Together the two statements set the same
 			' columns as the INSERT, apart from the key, and no column appears in both.
 			sSql = "UPDATE PESSOA_FIS_FUNC SET "
-			sSql = sSql & "pffESProcJudFGTS =%" & CStr(mpffESProcJudFGTS)
+			sSql = sSql & "pffESProcJudFGTS =%" & mpffESProcJudFGTS
 			sSql = sSql & ",pffESProcJudFGTSNro =$[" & mpffESProcJudFGTSNro & "]"
-			sSql = sSql & ",pffESProcJudCSind =%" & CStr(mpffESProcJudCSind)
+			sSql = sSql & ",pffESProcJudCSind =%" & mpffESProcJudCSind
 			sSql = sSql & ",pffESProcJudCSindNro =$[" & mpffESProcJudCSindNro & "]"
-			sSql = sSql & ",pffESProcJudSPIRRF =%" & CStr(mpffESProcJudSPIRRF)
+			sSql = sSql & ",pffESProcJudSPIRRF =%" & mpffESProcJudSPIRRF
 			sSql = sSql & ",pffESProcJudSPIRRFNro =$[" & mpffESProcJudSPIRRFNro & "]"
-			sSql = sSql & ",pffESProcJudSPRPPS =%" & CStr(mpffESProcJudSPRPPS)
+			sSql = sSql & ",pffESProcJudSPRPPS =%" & mpffESProcJudSPRPPS
 			sSql = sSql & ",pffESProcJudSPRPPSNro =$[" & mpffESProcJudSPRPPSNro & "]"
-			sSql = sSql & ",pffESProcJudBNIRRF =%" & CStr(mpffESProcJudBNIRRF)
+			sSql = sSql & ",pffESProcJudBNIRRF =%" & mpffESProcJudBNIRRF
 			sSql = sSql & ",pffESProcJudBNIRRFNro =$[" & mpffESProcJudBNIRRFNro & "]"
-			sSql = sSql & ",pffESProcJudBNRPPS =%" & CStr(mpffESProcJudBNRPPS)
+			sSql = sSql & ",pffESProcJudBNRPPS =%" & mpffESProcJudBNRPPS
 			sSql = sSql & ",pffESProcJudBNRPPSNro =$[" & mpffESProcJudBNRPPSNro & "]"
 			
-			sSql = sSql & ",pffESIdAbPerman =%" & CStr(mpffESIdAbPerman)
+			sSql = sSql & ",pffESIdAbPerman =%" & mpffESIdAbPerman
 			If Not IsDate6(mpffESDtAbPerman) Then
 				sSql = sSql & ",pffESDtAbPerman  = NULL"
 			Else
 				sSql = sSql & ",pffESDtAbPerman  =@" & mpffESDtAbPerman
 			End If
-			sSql = sSql & ",pffESIdCtrParcRem =%" & CStr(mpffESIdCtrParcRem)
+			sSql = sSql & ",pffESIdCtrParcRem =%" & mpffESIdCtrParcRem
 			If Not IsDate6(mpffESDtCtrParcRem) Then
 				sSql = sSql & ",pffESDtCtrParcRem  = NULL"
 			Else
 				sSql = sSql & ",pffESDtCtrParcRem  =@" & mpffESDtCtrParcRem
 			End If
-			sSql = sSql & ",pffESIdTetoRegGeral =%" & CStr(mpffESIdTetoRegGeral)
-			sSql = sSql & ",pffESIdRemCrgCedente =%" & CStr(mpffESIdRemCrgCedente)
+			sSql = sSql & ",pffESIdTetoRegGeral =%" & mpffESIdTetoRegGeral
+			sSql = sSql & ",pffESIdRemCrgCedente =%" & mpffESIdRemCrgCedente
 			
 			sSql = sSql & ",pffEScpfAntMdCpf =$[" & mpffEScpfAntMdCpf & "]"
 			sSql = sSql & ",pffESmatricAntMdCpf =$[" & mpffESmatricAntMdCpf & "]"
@@ -1003,7 +1003,7 @@ Partial Public Class CRCadastroDePessoal
 			sSql = sSql & ",pffESobservacaoMdCpf =$[" & mpffESobservacaoMdCpf & "]"
 			
 			sSql = sSql & " WHERE "
-			sSql = sSql & " pffCodPessoa =%" & CStr(mvarCodPessoa)
+			sSql = sSql & " pffCodPessoa =%" & mvarCodPessoa
 		End If
 		
 		' Runs whatever statement the branch above left in sSql: either the full INSERT or the

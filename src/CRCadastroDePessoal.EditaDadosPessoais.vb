@@ -67,7 +67,7 @@ Partial Public Class CRCadastroDePessoal
         ' This existence check runs outside the transaction. An empty result means there is no
         ' such person, and nothing is written.
         pSQL = "SELECT * FROM PESSOA_PESS"
-        pSQL = pSQL & " WHERE pesCodPessoa =%" & CStr(mvarCodPessoa)
+        pSQL = pSQL & " WHERE pesCodPessoa =%" & mvarCodPessoa
         ' CR_Traduz turns this marked-up text into CR_SQLGerado for the connection. Each value is
         ' joined into the text as it stands, behind the marker for its kind (%, $[...], @, #), so
         ' a new field must use the same marker as the fields of its kind.
@@ -99,7 +99,7 @@ Partial Public Class CRCadastroDePessoal
             pSQL = "UPDATE PESSOA_PESS SET "
             ' The first SET item has no leading comma and every later item starts with one. This
             ' is what lets the optional columns be added or left out in any combination.
-            pSQL = pSQL & " pesNroFilial =%" & CStr(mvarNroFilial)
+            pSQL = pSQL & " pesNroFilial =%" & mvarNroFilial
             pSQL = pSQL & ",pesNomeExtenso =$[" & mvarNomeExtenso & "]"
             pSQL = pSQL & ",pesNomeReduzido =$[" & mpesNomeReduzido & "]"
 
@@ -115,11 +115,11 @@ Partial Public Class CRCadastroDePessoal
             pSQL = pSQL & ",pesRamal =$[" & mpesRamal & "]"
             pSQL = pSQL & ",pesFax =$[" & mpesFax & "]"
 
-            pSQL = pSQL & ",pesCandidato =%" & CStr(mvarCandidato)
+            pSQL = pSQL & ",pesCandidato =%" & mvarCandidato
             pSQL = pSQL & ",pesTipoPessoa =$[" & mpesTipoPessoa & "]"
-            pSQL = pSQL & ",pesConfidencial =%" & CStr(mpesConfidencial)
+            pSQL = pSQL & ",pesConfidencial =%" & mpesConfidencial
 
-            pSQL = pSQL & ",pesMatrExterna =%" & CStr(mvarMatrExterna)
+            pSQL = pSQL & ",pesMatrExterna =%" & mvarMatrExterna
             ' Every save clears pesReserva, whatever it held before.
             pSQL = pSQL & ",pesReserva =NULL"
             pSQL = pSQL & ",pesEmail =$[" & mpesEmail & "]"
@@ -132,11 +132,11 @@ Partial Public Class CRCadastroDePessoal
 
             pSQL = pSQL & ",pesTelCelularExtra=$[" & mpesTelCelularExtra & "]"
             pSQL = pSQL & ",pesLogin=$[" & mpesLogin & "]"
-            pSQL = pSQL & ",pesAdminPortalWeb=%" & CStr(mpesAdminPortalWeb)
+            pSQL = pSQL & ",pesAdminPortalWeb=%" & mpesAdminPortalWeb
             ' The three flags come from the column checks at the top of the method. Each one
             ' guards exactly one column.
             If pColunaOKProsop = True Then
-                pSQL = pSQL & ",pesAdminTrabConosco=%" & CStr(mpesAdminTrabConosco)
+                pSQL = pSQL & ",pesAdminTrabConosco=%" & mpesAdminTrabConosco
             End If
             If pColunaOKDash = True Then
                 pSQL = pSQL & ",pesEmailPessoal=$[" & mpesEmailPessoal & "]"
@@ -144,9 +144,9 @@ Partial Public Class CRCadastroDePessoal
 
             'CAMPOS PARA ADICIONAR PROVISORIAMENTE EM CONJUNTO COM DCPES77 - CR00658-3
             If pColunaOKAdDash = True Then
-                pSQL = pSQL & ",pesAdminDASH=%" & CStr(mpesAdminDASH)
+                pSQL = pSQL & ",pesAdminDASH=%" & mpesAdminDASH
             End If
-            pSQL = pSQL & ",pesOrdenador=%" & CStr(mpesOrdenador)
+            pSQL = pSQL & ",pesOrdenador=%" & mpesOrdenador
 
             pSQL = pSQL & ",pesESEndTpLogradouro=$[" & mpesESEndTpLogradouro & "]"
             pSQL = pSQL & ",pesESEndCodMunicipio=$[" & mpesESEndCodMunicipio & "]"
@@ -158,7 +158,7 @@ Partial Public Class CRCadastroDePessoal
             pSQL = pSQL & ",pesESExtBairro=$[" & mpesESExtBairro & "]"
             pSQL = pSQL & ",pesESExtNomeCidade=$[" & mpesESExtNomeCidade & "]"
             pSQL = pSQL & ",pesESExtCodPostal=$[" & mpesESExtCodPostal & "]"
-            pSQL = pSQL & ",pesESResidExterior=%" & CStr(mpesESResidExterior)
+            pSQL = pSQL & ",pesESResidExterior=%" & mpesESResidExterior
 
             ' This check is made here rather than with the other flags. Only pesCEmergNome is
             ' looked up, yet all three emergency-contact columns are written, so the three must
@@ -169,7 +169,7 @@ Partial Public Class CRCadastroDePessoal
                 pSQL = pSQL & ",pesCEmergTelefone=$[" & mpesCEmergTelefone & "]"
             End If
 
-            pSQL = pSQL & " WHERE pesCodPessoa =%" & CStr(mvarCodPessoa)
+            pSQL = pSQL & " WHERE pesCodPessoa =%" & mvarCodPessoa
 
             With oSql
                 If .CR_Traduz(pSQL, False) Then
@@ -189,7 +189,7 @@ Partial Public Class CRCadastroDePessoal
             pSQL = "UPDATE MATRICULA_EXTERNA"
             pSQL = pSQL & " SET mteNomeExtenso=$[" & mvarNomeExtenso
             ' The closing "]" of the name opens this piece, so the two pieces must stay paired.
-            pSQL = pSQL & "] WHERE mteCodPessoa=%" & CStr(mvarCodPessoa)
+            pSQL = pSQL & "] WHERE mteCodPessoa=%" & mvarCodPessoa
             With oSql
                 If .CR_Traduz(pSQL, False) Then
                     mvarCn.Execute(.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
@@ -296,7 +296,7 @@ Partial Public Class CRCadastroDePessoal
                     pSQL = pSQL & ",pfiCNHDtVencimento =@" & mpfiCNHDtVencimento
                 End If
                 pSQL = pSQL & ",pfiTpFtrSangue =$[" & mpfiTpFtrSangue & "]"
-                pSQL = pSQL & ",pfiDoador =%" & CStr(mpfiDoador)
+                pSQL = pSQL & ",pfiDoador =%" & mpfiDoador
                 If Not VB6.IsDate6(mpfiDataUltimaDoacao) Then
                     pSQL = pSQL & ",pfiDataUltimaDoacao = NULL"
                 Else
@@ -305,10 +305,10 @@ Partial Public Class CRCadastroDePessoal
 
                 pSQL = pSQL & ",pfiEstrangCartNro =$[" & mpfiEstrangCartNro & "]"
                 pSQL = pSQL & ",pfiEstrangRENro =$[" & mpfiEstrangRENro & "]"
-                pSQL = pSQL & ",pfiNaturalizado =%" & CStr(mpfiNaturalizado)
+                pSQL = pSQL & ",pfiNaturalizado =%" & mpfiNaturalizado
                 pSQL = pSQL & ",pfiDecreto =$[" & mpfiDecreto & "]"
 
-                pSQL = pSQL & ",pfiTpVisto =%" & CStr(mpfiTpVisto)
+                pSQL = pSQL & ",pfiTpVisto =%" & mpfiTpVisto
                 If Not VB6.IsDate6(mpfiVenctoVisto) Then
                     pSQL = pSQL & ",pfiVenctoVisto = NULL"
                 Else
@@ -324,27 +324,26 @@ Partial Public Class CRCadastroDePessoal
                 Else
                     pSQL = pSQL & ",pfiVenctoDI =@" & mpfiVenctoDI
                 End If
-                pSQL = pSQL & ",pfiCasadoBras =%" & CStr(mpfiCasadoBras)
+                pSQL = pSQL & ",pfiCasadoBras =%" & mpfiCasadoBras
                 If Not VB6.IsDate6(mpfiDtChegada) Then
                     pSQL = pSQL & ",pfiDtChegada = NULL"
                 Else
                     pSQL = pSQL & ",pfiDtChegada =@" & mpfiDtChegada
                 End If
-                ' Height, weight and shoe size are joined in with the "#" marker. Unlike the "%"
-                ' fields, they are not passed through CStr.
+                ' Height, weight and shoe size are joined in with the "#" marker.
                 pSQL = pSQL & ",pfiFisAltura = #" & mpfiFisAltura
                 pSQL = pSQL & ",pfiFisPeso = #" & mpfiFisPeso
                 pSQL = pSQL & ",pfiFisCorCabelo =$[" & mpfiFisCorCabelo & "]"
                 pSQL = pSQL & ",pfiFisCorOlhos =$[" & mpfiFisCorOlhos & "]"
-                pSQL = pSQL & ",pfiManequim =%" & CStr(mpfiManequim)
+                pSQL = pSQL & ",pfiManequim =%" & mpfiManequim
                 pSQL = pSQL & ",pfiNumeroCalcado =#" & mpfiNumeroCalcado
 
                 ' Like pesReserva, this is cleared on every save.
                 pSQL = pSQL & ",pfiReserva =NULL"
 
-                pSQL = pSQL & ",pfiDeficFisico=%" & CStr(mpfiDeficFisico)
-                pSQL = pSQL & ",PFINroCamisa=%" & CStr(mPFINroCamisa)
-                pSQL = pSQL & ",pfiFumante=%" & CStr(mpfiFumante)
+                pSQL = pSQL & ",pfiDeficFisico=%" & mpfiDeficFisico
+                pSQL = pSQL & ",PFINroCamisa=%" & mPFINroCamisa
+                pSQL = pSQL & ",pfiFumante=%" & mpfiFumante
                 pSQL = pSQL & ",pfiTipoDeficiencia =$[" & mpfiTipoDeficiencia & "]"
                 pSQL = pSQL & ",pfiNroCartNacSaude =$[" & mpfiNroCartNacSaude & "]"
                 pSQL = pSQL & ",pfiNroDeclNascVivo =$[" & mpfiNroDeclNascVivo & "]"
@@ -384,39 +383,39 @@ Partial Public Class CRCadastroDePessoal
                 Else
                     pSQL = pSQL & ",pfiESCNHDtExpedicao =@" & mpfiESCNHDtExpedicao
                 End If
-                pSQL = pSQL & ",pfiESResidenciaPropria=%" & CStr(mpfiESResidenciaPropria)
-                pSQL = pSQL & ",pfiESRecursoFGTS=%" & CStr(mpfiESRecursoFGTS)
+                pSQL = pSQL & ",pfiESResidenciaPropria=%" & mpfiESResidenciaPropria
+                pSQL = pSQL & ",pfiESRecursoFGTS=%" & mpfiESRecursoFGTS
                 If Not VB6.IsDate6(mpfiESEstrDtNaturalizacao) Then
                     pSQL = pSQL & ",pfiESEstrDtNaturalizacao = NULL"
                 Else
                     pSQL = pSQL & ",pfiESEstrDtNaturalizacao =@" & mpfiESEstrDtNaturalizacao
                 End If
-                pSQL = pSQL & ",pfiESEstrFilhosBr=%" & CStr(mpfiESEstrFilhosBr)
-                pSQL = pSQL & ",pfiESDeficDeMotora=%" & CStr(mpfiESDeficDeMotora)
-                pSQL = pSQL & ",pfiESDeficDeVisual=%" & CStr(mpfiESDeficDeVisual)
-                pSQL = pSQL & ",pfiESDeficDeAuditiva=%" & CStr(mpfiESDeficDeAuditiva)
-                pSQL = pSQL & ",pfiESDeficReabilitado=%" & CStr(mpfiESDeficReabilitado)
+                pSQL = pSQL & ",pfiESEstrFilhosBr=%" & mpfiESEstrFilhosBr
+                pSQL = pSQL & ",pfiESDeficDeMotora=%" & mpfiESDeficDeMotora
+                pSQL = pSQL & ",pfiESDeficDeVisual=%" & mpfiESDeficDeVisual
+                pSQL = pSQL & ",pfiESDeficDeAuditiva=%" & mpfiESDeficDeAuditiva
+                pSQL = pSQL & ",pfiESDeficReabilitado=%" & mpfiESDeficReabilitado
                 pSQL = pSQL & ",pfiESDeficObservacao=$[" & mpfiESDeficObservacao & "]"
 
-                pSQL = pSQL & ",pfiESDeficDeMental=%" & CStr(mpfiESDeficDeMental)
-                pSQL = pSQL & ",pfiESDeficDeIntelectual=%" & CStr(mpfiESDeficDeIntelectual)
+                pSQL = pSQL & ",pfiESDeficDeMental=%" & mpfiESDeficDeMental
+                pSQL = pSQL & ",pfiESDeficDeIntelectual=%" & mpfiESDeficDeIntelectual
                 If Not VB6.IsDate6(mpfiESCNHDtPrimHabilitacao) Then
                     pSQL = pSQL & ",pfiESCNHDtPrimHabilitacao = NULL"
                 Else
                     pSQL = pSQL & ",pfiESCNHDtPrimHabilitacao =@" & mpfiESCNHDtPrimHabilitacao
                 End If
                 pSQL = pSQL & ",pfiESCNHEstadoEmissor=$[" & mpfiESCNHEstadoEmissor & "]"
-                pSQL = pSQL & ",pfiESEstrClassifCond=%" & CStr(mpfiESEstrClassifCond)
-                pSQL = pSQL & ",pfiESEstrTmpResid=%" & CStr(mpfiESEstrTmpResid)
+                pSQL = pSQL & ",pfiESEstrClassifCond=%" & mpfiESEstrClassifCond
+                pSQL = pSQL & ",pfiESEstrTmpResid=%" & mpfiESEstrTmpResid
                 pSQL = pSQL & ",pfiNomeSocial =$[" & mpfiNomeSocial & "]"
                 pSQL = pSQL & ",pfiCodSindCategProf =$[" & mpfiCodSindCategProf & "]"
-                pSQL = pSQL & ",pfiESIncFisMen=%" & CStr(mpfiESIncFisMen)
+                pSQL = pSQL & ",pfiESIncFisMen=%" & mpfiESIncFisMen
                 If Not VB6.IsDate6(mpfiESDtIncFisMen) Then
                     pSQL = pSQL & ",pfiESDtIncFisMen = NULL"
                 Else
                     pSQL = pSQL & ",pfiESDtIncFisMen =@" & mpfiESDtIncFisMen
                 End If
-                pSQL = pSQL & " WHERE pfiCodPessoa =%" & CStr(mvarCodPessoa)
+                pSQL = pSQL & " WHERE pfiCodPessoa =%" & mvarCodPessoa
 
                 With oSql
                     If .CR_Traduz(pSQL, False) Then
@@ -432,7 +431,7 @@ Partial Public Class CRCadastroDePessoal
 
                 ' Company branch: only the PESSOA_JURIDICA row is written, except in the client
                 ' configuration handled below.
-                pSQL = pSQL & " pjuTipoPJuridica =%" & CStr(mpjuTipoPJuridica)
+                pSQL = pSQL & " pjuTipoPJuridica =%" & mpjuTipoPJuridica
                 pSQL = pSQL & ",pjuCGCCompleto =$[" & mpjuCGCCompleto & "]"
                 pSQL = pSQL & ",pjuCEINumero =$[" & mpjuCEINumero & "]"
                 pSQL = pSQL & ",pjuCPFNumeroDigito =$[" & mpjuCPFNumeroDigito & "]"
@@ -441,7 +440,7 @@ Partial Public Class CRCadastroDePessoal
                 pSQL = pSQL & ",pjuEspecialidade =$[" & mpjuEspecialidade & "]"
                 pSQL = pSQL & ",pjuNomeContato =$[" & mpjuNomeContato & "]"
                 pSQL = pSQL & " WHERE "
-                pSQL = pSQL & " pjuCodPessoa =%" & CStr(mvarCodPessoa)
+                pSQL = pSQL & " pjuCodPessoa =%" & mvarCodPessoa
 
                 With oSql
                     If .CR_Traduz(pSQL, False) Then
@@ -459,7 +458,7 @@ Partial Public Class CRCadastroDePessoal
                 If mvarCustomID = "CST0192" Then
                     pSQL = "SELECT PF.pfiCodPessoa FROM PESSOA_FISICA PF"
                     pSQL = pSQL & " WHERE "
-                    pSQL = pSQL & " PF.pfiCodPessoa=%" & CStr(mvarCodPessoa)
+                    pSQL = pSQL & " PF.pfiCodPessoa=%" & mvarCodPessoa
 
                     With oSql
                         If .CR_Traduz(pSQL, False) Then
@@ -516,7 +515,7 @@ Partial Public Class CRCadastroDePessoal
                     'Campos do Proposta e-social
                     pSQL = pSQL & ",pfiESNascCodMunicipio=$[" & mpfiESNascCodMunicipio & "]"
                     pSQL = pSQL & ",pfiESNascCodPaisNascto=$[" & mpfiESNascCodPaisNascto & "]"
-                    pSQL = pSQL & " WHERE pfiCodPessoa =%" & CStr(mvarCodPessoa)
+                    pSQL = pSQL & " WHERE pfiCodPessoa =%" & mvarCodPessoa
 
                     With oSql
                         If .CR_Traduz(pSQL, False) Then
