@@ -22,7 +22,7 @@ Partial Public Class CRCadastroDePessoal
         Dim pRD As ADODB.Recordset
         Dim pColunaOK As Boolean
         Dim pColunaOKProsop As Boolean
-        Dim pColunaOKDash As Boolean
+        Dim pColunaOKEmailPessoal As Boolean
         Dim pColunaOKAdDash As Boolean
 
         pSQL = ""
@@ -56,9 +56,9 @@ Partial Public Class CRCadastroDePessoal
         ' exists.
         If pColunaOK Then pColunaOKProsop = True
 
-        pColunaOKDash = False
+        pColunaOKEmailPessoal = False
         pColunaOK = CR_f77ExisteColunaTabela("PESSOA_PESS", "pesEmailPessoal")
-        If pColunaOK Then pColunaOKDash = True
+        If pColunaOK Then pColunaOKEmailPessoal = True
 
         pColunaOKAdDash = False
         pColunaOK = CR_f77ExisteColunaTabela("PESSOA_PESS", "pesAdminDASH")
@@ -138,7 +138,7 @@ Partial Public Class CRCadastroDePessoal
             If pColunaOKProsop = True Then
                 pSQL = pSQL & ",pesAdminTrabConosco=%" & mpesAdminTrabConosco
             End If
-            If pColunaOKDash = True Then
+            If pColunaOKEmailPessoal = True Then
                 pSQL = pSQL & ",pesEmailPessoal=$[" & mpesEmailPessoal & "]"
             End If
 
